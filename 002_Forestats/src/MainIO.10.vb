@@ -214,10 +214,4 @@ Err_sync:
         MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
         Return -1
     End Function
-
-    Private Shared Function SqlText(ByVal value As Object) As String
-        ' Doubles each single quote so the text stays inside its quoted SQL literal; for example,
-        ' Smith's Farm becomes Smith''s Farm.
-        Return Replace(CStr(value & ""), "'", "''")
-    End Function
 End Class

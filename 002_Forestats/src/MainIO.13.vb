@@ -8,8 +8,6 @@ Imports System.Array
 Imports System.Data
 Imports System.Math
 Imports System.Convert
-Imports System.ICloneable
-Imports System.IComparable
 
 
 Partial Public Class MainIO

@@ -2,7 +2,6 @@ Partial Public Class MainIO
 
 #Region "Variables and Constants"
   'Constants
-  Public Const iTrial As Integer = 60
   Public Const sWebsite As String = "http://www.vendor.example/"
   Const sExecutable As String = "ForeSTats.exe"
   Public Const sChangeNotificationTitle As String = "Change Notification"

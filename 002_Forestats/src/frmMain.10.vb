@@ -388,7 +388,7 @@ Partial Public Class frmMain
             Me.frmTreeClassSplit.ShowInTaskbar = False
 
             frmTreeClassSplit.Show()
-            ActiveForm.TopMost = True
+            frmTreeClassSplit.TopMost = True
 
             frmTreeClassSplit.BringToFront()
             Exit Sub
@@ -404,7 +404,7 @@ ErrorHandler:
             Me.frmTreeClassSplit.ShowInTaskbar = False
 
             frmTreeClassSplit.Show()
-            ActiveForm.TopMost = True
+            frmTreeClassSplit.TopMost = True
 
         End If
 ErrHandler:

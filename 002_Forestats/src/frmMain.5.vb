@@ -240,26 +240,26 @@ Partial Public Class frmMain
     Private Sub itmAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles itmAbout.Click
         On Error GoTo ErrorHandler
         frmAbout.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmAbout.TopMost = True
         frmAbout.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmAbout = New frmAbout
         frmAbout.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmAbout.TopMost = True
     End Sub
     Private Sub itmEULA_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles itmEULA.Click
         On Error GoTo ErrorHandler
         frmEULA.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmEULA.TopMost = True
         frmEULA.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmEULA = New frmEULA
         frmEULA.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmEULA.TopMost = True
     End Sub
     Private Sub itmSurveyor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         CallSurveyorForm()
@@ -267,26 +267,26 @@ ErrorHandler:
     Private Sub CallSurveyorForm()
         On Error GoTo ErrorHandler
         frmSurveyor.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmSurveyor.TopMost = True
         frmSurveyor.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmSurveyor = New frmSurveyor
         frmSurveyor.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmSurveyor.TopMost = True
     End Sub
     Private Sub CallLicensingForm()
         On Error GoTo ErrorHandler
         frmLicensing.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmLicensing.TopMost = True
         frmLicensing.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmLicensing = New frmLicensing
         frmLicensing.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmLicensing.TopMost = True
     End Sub
     Private Sub CallLandOwnersForm(ByVal dtCreated As Date)
         tabMain.Tabs("LandOwner").Selected = True
@@ -313,63 +313,63 @@ ErrorHandler:
     Private Sub CallStatesForm()
         On Error GoTo ErrorHandler
         frmStates.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmStates.TopMost = True
         frmStates.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmStates = New frmStates
         frmStates.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmStates.TopMost = True
     End Sub
     Private Sub CallSpeciesForm()
         On Error GoTo ErrorHandler
         frmSpecies.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmSpecies.TopMost = True
         frmSpecies.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmSpecies = New frmSpecies
         frmSpecies.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmSpecies.TopMost = True
     End Sub
     Private Sub CallUnitOfMeasureForm()
         On Error GoTo ErrorHandler
         frmUnitOfMeasure.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmUnitOfMeasure.TopMost = True
         frmUnitOfMeasure.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmUnitOfMeasure = New frmUnitOfMeasure
         frmUnitOfMeasure.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmUnitOfMeasure.TopMost = True
     End Sub
     Private Sub CallTreeClassesForm()
         On Error GoTo ErrorHandler
         frmTreeClasses.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmTreeClasses.TopMost = True
         frmTreeClasses.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmTreeClasses = New frmTreeClasses
         frmTreeClasses.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmTreeClasses.TopMost = True
     End Sub
 
     Private Sub CallPrismsForm()
         On Error GoTo ErrorHandler
         frmPrisms.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmPrisms.TopMost = True
         frmPrisms.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmPrisms = New frmPrisms
         frmPrisms.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmPrisms.TopMost = True
     End Sub
 
 #End Region
@@ -537,26 +537,26 @@ ErrorHandler:
     Private Sub CallSlopesForm()
         On Error GoTo ErrorHandler
         frmSlopes.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmSlopes.TopMost = True
         frmSlopes.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmSlopes = New frmSlopes
         frmSlopes.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmSlopes.TopMost = True
     End Sub
     Private Sub CallPracticesForm()
         On Error GoTo ErrorHandler
         frmPractices.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmPractices.TopMost = True
         frmPractices.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmPractices = New frmPractices
         frmPractices.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmPractices.TopMost = True
     End Sub
 
 	Private Sub frmMain_Closed(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
@@ -565,14 +565,14 @@ ErrorHandler:
 	Private Sub CallSynchronizeForm()
 		On Error GoTo ErrorHandler
 		frmSynchronize.Show()
-		System.Windows.Forms.Form.ActiveForm.TopMost = True
+		frmSynchronize.TopMost = True
 		frmSynchronize.BringToFront()
 		Exit Sub
 ErrorHandler:
 		On Error GoTo 0
 		frmSynchronize = New frmSynchronize
 		frmSynchronize.Show()
-		System.Windows.Forms.Form.ActiveForm.TopMost = True
+		frmSynchronize.TopMost = True
 	End Sub
 
 
@@ -711,14 +711,14 @@ ErrorHandler:
     Private Sub CallCopyingForm()
         On Error GoTo ErrorHandler
         frmCopying.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmCopying.TopMost = True
         frmCopying.BringToFront()
         Exit Sub
 ErrorHandler:
         On Error GoTo 0
         frmCopying = New frmCopying
         frmCopying.Show()
-        System.Windows.Forms.Form.ActiveForm.TopMost = True
+        frmCopying.TopMost = True
     End Sub
     Private Sub itmLicensing_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pctLicensing.Click
         CallLicensingForm()

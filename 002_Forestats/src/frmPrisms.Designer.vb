@@ -16,6 +16,7 @@ Partial Class frmPrisms
 
     Friend WithEvents grdPrisms As System.Windows.Forms.DataGrid
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
+    Friend WithEvents itmReset As System.Windows.Forms.MenuItem
     Friend WithEvents itmClose As System.Windows.Forms.MenuItem
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -24,6 +25,7 @@ Partial Class frmPrisms
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmPrisms))
         Me.grdPrisms = New System.Windows.Forms.DataGrid
         Me.MainMenu1 = New System.Windows.Forms.MainMenu
+        Me.itmReset = New System.Windows.Forms.MenuItem
         Me.itmClose = New System.Windows.Forms.MenuItem
         CType(Me.grdPrisms, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -41,11 +43,16 @@ Partial Class frmPrisms
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.itmClose})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.itmReset, Me.itmClose})
+        '
+        'itmReset
+        '
+        Me.itmReset.Index = 0
+        Me.itmReset.Text = "&Reset"
         '
         'itmClose
         '
-        Me.itmClose.Index = 0
+        Me.itmClose.Index = 1
         Me.itmClose.Text = "C&lose"
         '
         'frmPrisms

@@ -120,7 +120,7 @@ Public Class frmUnitOfMeasure
         On Error GoTo L0
 
         frmUserDefined.Show()
-        Form.ActiveForm.TopMost = True
+        frmUserDefined.TopMost = True
         frmUserDefined.BringToFront()
         Exit Sub
 
@@ -130,7 +130,7 @@ L0:
         On Error GoTo 0
         frmUserDefined = New frmUnitofMeasureUserDefined()
         frmUserDefined.Show()
-        Form.ActiveForm.TopMost = True
+        frmUserDefined.TopMost = True
     End Sub
 
 
