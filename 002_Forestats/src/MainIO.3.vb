@@ -36,7 +36,7 @@ Partial Public Class MainIO
             .ActiveConnection = oConn
             .CommandTimeout = iTrial
             .CommandType = ADODB.CommandTypeEnum.adCmdText
-220:        .CommandText = "delete from TreeClasses where ClassID = '" & Trim(Str(sClassID)) & "';"
+220:        .CommandText = "delete from TreeClasses where ClassID = '" & SqlText(Trim(sClassID)) & "';"
 230:        .Execute()
         End With
 
