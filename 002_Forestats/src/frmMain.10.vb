@@ -483,7 +483,7 @@ ErrHandler:
     End Sub
 
 
-    Private Sub btnInsert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsert.Click
+    Private Sub btnInsert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' These locals shadow the form fields of the same names, so the fields keep referring to
         ' the last row's controls.
         Dim btnInsert As Button

@@ -109,4 +109,197 @@ Public Class SurveyingTests
         Assert.Equal("Smith Farm", TestDatabase.Scalar("select group_concat(Name) from LandOwners"))
     End Sub
 
+    ''' <summary>
+    ''' Goes on from a saved landowner to the Property tab and saves a property there.
+    ''' </summary>
+    Public Shared Sub AddProperty(ByVal frm As frmMain, ByVal sSection As String, ByVal sTownship As String, Optional ByVal bTimber As Boolean = False)
+        frm.tabMain.Tabs("Property").Selected = True
+        frm.itmCancel.PerformClick()
+        frm.txtPropDescription.Text = "Section " & sSection
+        frm.txtPropSection.Text = sSection
+        frm.cmbPropCounty.Text = "Story"
+        frm.cmbPropTownship.Text = sTownship
+        frm.cmbPropRange.Text = "R24W"
+        frm.chkPropTimber.Checked = bTimber
+        Save(frm)
+        ' A saved property is picked from the grid before going on; the first one is row 0.
+        If Not bTimber Then AdminTests.SelectRow(frm.grdProperties, 0)
+    End Sub
+
+    <Fact>
+    Public Sub PropertiesAreAddedListedAndDeleted()
+        SetUp()
+        Using frm As frmMain = OpenWithLandOwner("Smith Farm")
+            frm.tabMain.Tabs("Property").Selected = True
+            Assert.Equal("IA", frm.txtPropState.Text)
+            frm.txtPropDescription.Text = "North forty"
+            frm.cmbPropCounty.Text = "Story"
+            frm.cmbPropTownship.Text = "T83N"
+            frm.cmbPropRange.Text = "R24W"
+            Dialogs.Answer()
+            frm.itmSave.PerformClick()
+            Assert.Equal("Section must be entered", Dialogs.Messages.Single())
+            frm.txtPropSection.Text = "12"
+            Save(frm)
+            AdminTests.SelectRow(frm.grdProperties, 0)
+            Assert.Equal("North forty", frm.txtPropDescription.Text)
+            Assert.True(IsDate(frm.txtPropCreated.Text))
+            Assert.True(frm.tabMain.Tabs("Stand").Enabled)
+            Assert.True(frm.tabMain.Tabs("Report").Enabled)
+
+            ' A timber property gets its timber stand and plot at once.
+            AddProperty(frm, "13", "T84N", True)
+            Assert.Equal("Timber", TestDatabase.Scalar("select Name from Stands"))
+            Assert.Equal("Timber", TestDatabase.Scalar("select Notes from Plots"))
+
+            ' The county, township and range lists offer what was entered before.
+            frm.itmCancel.PerformClick()
+            Assert.Contains("Story", frm.cmbPropCounty.Items.Cast(Of String))
+            frm.cmbPropCounty.Text = "Story"
+            TestDatabase.CallPrivate(frm, "PopulatePropTownship")
+            Assert.Equal(New String() {"", "T83N", "T84N"}, frm.cmbPropTownship.Items.Cast(Of String).ToArray())
+            frm.cmbPropTownship.Text = "T83N"
+            TestDatabase.CallPrivate(frm, "PopulatePropRange")
+            Assert.Contains("R24W", frm.cmbPropRange.Items.Cast(Of String))
+
+            frm.itmReset.PerformClick()
+            AdminTests.SelectRow(frm.grdProperties, 0)
+            Assert.Equal("12", frm.txtPropSection.Text)
+            Dialogs.Answer("Yes")
+            frm.itmDelete.PerformClick()
+        End Using
+        Assert.Equal("13", TestDatabase.Scalar("select group_concat(Section) from Properties"))
+        Assert.True(CBool(TestDatabase.Scalar("select Timber from Properties")))
+    End Sub
+
+    <Fact>
+    Public Sub StandsAreAddedChangedAndDeleted()
+        SetUp()
+        Using frm As frmMain = OpenWithLandOwner("Smith Farm")
+            AddProperty(frm, "12", "T83N")
+            frm.tabMain.Tabs("Stand").Selected = True
+            Assert.Equal("Township: T83N; Range: R24W; Section: 12", frm.txtStandProperty.Text)
+            frm.txtStandName.Text = "Oak ridge"
+            frm.txtStandDesc.Text = "South slope"
+            frm.calStandReadingDate.Value = New Date(2026, 10, 1)
+            frm.txtStandAcreage.Text = "40.5"
+            frm.cmbPrismFactor.SelectedItem = 20
+            frm.cmbSlope.SelectedItem = 30
+            frm.cmbStandingTree.SelectedIndex = 1
+            frm.txtStandYear.Text = "2020"
+            Dialogs.Answer()
+            frm.itmSave.PerformClick()
+            Assert.Equal("Practice needs to be entered when year entered", Dialogs.Messages.Single())
+            frm.cmbPractice.SelectedItem = "Thinning"
+            Save(frm)
+            AdminTests.SelectRow(frm.grdStands, 0)
+            Assert.True(IsDate(frm.txtStandCreated.Text))
+            Assert.True(frm.tabMain.Tabs("Plot").Enabled)
+
+            frm.txtStandAcreage.Text = "41"
+            Save(frm)
+            Dim dtStands As DataTable = New MainIO().StandsRead(TestDatabase.GetPrivate(frm, "dtPropSelect"))
+            Dim drStand As DataRow = dtStands.Rows.Cast(Of DataRow).Single()
+            Assert.Equal(New Object() {"Oak ridge", "South slope", 41D, New Date(2026, 10, 1), 20, 30, False, 1, "2020"}, _
+                         New Object() {drStand("Name"), drStand("Description"), drStand("Acreage"), drStand("ReadingDate"), drStand("PrismFactor"), drStand("Slope"), drStand("StandingTree"), drStand("PracticeID"), drStand("PracticeYear")})
+
+            Dialogs.Answer("Yes")
+            frm.itmDelete.PerformClick()
+        End Using
+        Assert.Equal(0L, TestDatabase.Scalar("select count(*) from Stands"))
+    End Sub
+
+    ''' <summary>
+    ''' Goes on from a saved property to a new stand and its first plot.
+    ''' </summary>
+    Public Shared Sub AddStandAndPlot(ByVal frm As frmMain)
+        frm.tabMain.Tabs("Stand").Selected = True
+        frm.txtStandName.Text = "Oak ridge"
+        frm.txtStandAcreage.Text = "40"
+        frm.cmbPrismFactor.SelectedItem = 10
+        frm.cmbSlope.SelectedItem = 0
+        Save(frm)
+        AdminTests.SelectRow(frm.grdStands, 0)
+        frm.tabMain.Tabs("Plot").Selected = True
+        frm.txtPlotNotes.Text = "Plot 1"
+        Save(frm)
+        AdminTests.SelectRow(frm.grdPlots, 0)
+    End Sub
+
+    <Fact>
+    Public Sub PlotsAreAddedAndDeleted()
+        SetUp()
+        Using frm As frmMain = OpenWithLandOwner("Smith Farm")
+            AddProperty(frm, "12", "T83N")
+            AddStandAndPlot(frm)
+            Assert.Equal("Oak ridge", frm.txtPlotStandName.Text)
+            Assert.True(IsDate(frm.txtPlotCreated.Text))
+            Assert.True(frm.tabMain.Tabs("Tree").Enabled)
+            frm.itmCancel.PerformClick()
+            frm.txtPlotNotes.Text = "Plot 2"
+            Save(frm)
+            Assert.Equal(2L, TestDatabase.Scalar("select count(*) from Plots"))
+
+            AdminTests.SelectRow(frm.grdPlots, 0)
+            Assert.Equal("Plot 1", frm.txtPlotNotes.Text)
+            Dialogs.Answer("Yes")
+            frm.itmDelete.PerformClick()
+        End Using
+        Assert.Equal("Plot 2", TestDatabase.Scalar("select group_concat(Notes) from Plots"))
+    End Sub
+
+    ''' <summary>
+    ''' Fills one tree row on the Trees tab: nine panel controls a row.
+    ''' </summary>
+    Public Shared Sub FillTree(ByVal frm As frmMain, ByVal iRow As Integer, ByVal sSpecies As String, ByVal sDBH As String, ByVal sLength As String, ByVal sClass As String, ByVal sQuantity As String, ByVal sTenYear As String)
+        Dim oRow As Control.ControlCollection = frm.pnlTrees.Controls
+        oRow(iRow * 9 + 1).Text = sSpecies
+        oRow(iRow * 9 + 2).Text = sDBH
+        oRow(iRow * 9 + 3).Text = sLength
+        oRow(iRow * 9 + 4).Text = sClass
+        oRow(iRow * 9 + 5).Text = sQuantity
+        oRow(iRow * 9 + 6).Text = sTenYear
+    End Sub
+
+    Private Shared Function TreeRows(ByVal frm As frmMain) As String()
+        Dim sRows As New List(Of String)
+        For i As Integer = 0 To frm.pnlTrees.Controls.Count \ 9 - 1
+            sRows.Add(String.Join(" ", Enumerable.Range(1, 6).Select(Function(j) frm.pnlTrees.Controls(i * 9 + j).Text)))
+        Next
+        Return sRows.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub TreesAreEnteredInsertedRemovedSavedAndReopened()
+        SetUp()
+        Using frm As frmMain = OpenWithLandOwner("Smith Farm")
+            AddProperty(frm, "12", "T83N")
+            AddStandAndPlot(frm)
+            frm.tabMain.Tabs("Tree").Selected = True
+            Assert.Equal("Plot 1", frm.txtTreesPlot.Text)
+            FillTree(frm, 0, "WO", "14", "32", "2", "3", "1.5")
+            ' Enter on the last row's ten-year growth opens a new row below.
+            TestDatabase.CallPrivate(frm, "ProcessEnter", 6)
+            FillTree(frm, 1, "RM", "10", "16", "1", "1", "")
+            CType(frm.pnlTrees.Controls(9), Button).PerformClick()
+            Assert.Equal(New String() {"WO 14 32 2 3 1.5", "RM   1 1 ", "RM 10 16 1 1 "}, TreeRows(frm))
+            FillTree(frm, 1, "WO", "12", "24", "1", "2", "")
+            CType(frm.pnlTrees.Controls(9 + 7), Button).PerformClick()
+            Assert.Equal(New String() {"WO 14 32 2 3 1.5", "RM 10 16 1 1 "}, TreeRows(frm))
+
+            frm.pnlTrees.Controls(2).Text = "big"
+            Dialogs.Answer()
+            frm.itmSave.PerformClick()
+            Assert.StartsWith("Please verify DBH, length, and quantity are numeric", Dialogs.Messages(0))
+            Assert.Equal("Error during saving of the trees", Dialogs.Messages(1))
+            Assert.Equal(0L, TestDatabase.Scalar("select count(*) from Trees"))
+            frm.pnlTrees.Controls(2).Text = "14"
+            Save(frm)
+            frm.itmReset.PerformClick()
+            Assert.Equal(New String() {"WO 14 32 2 3 1.5", "RM 10 16 1 1 ", "RM   1 1 "}, TreeRows(frm))
+        End Using
+        Assert.Equal(78L, TestDatabase.Scalar("select TaperFactor from Trees where TreeID = 1"))
+        Assert.Equal(80L, TestDatabase.Scalar("select TaperFactor from Trees where TreeID = 2"))
+    End Sub
+
 End Class
