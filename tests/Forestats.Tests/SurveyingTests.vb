@@ -302,4 +302,51 @@ Public Class SurveyingTests
         Assert.Equal(80L, TestDatabase.Scalar("select TaperFactor from Trees where TreeID = 2"))
     End Sub
 
+    <Fact>
+    Public Sub TreesScreenMovesToPreviousNextAndNewPlots()
+        SetUp()
+        Using frm As frmMain = OpenWithLandOwner("Smith Farm")
+            AddProperty(frm, "12", "T83N")
+            AddStandAndPlot(frm)
+            frm.tabMain.Tabs("Tree").Selected = True
+            frm.btnTreeNewPlot.PerformClick()
+            Assert.Equal("Plot 2", frm.txtTreesPlot.Text)
+            Thread.Sleep(1100)
+            frm.btnTreeNewPlot.PerformClick()
+            Assert.Equal("Plot 3", frm.txtTreesPlot.Text)
+            frm.btnTreePrevPlot.PerformClick()
+            Assert.Equal("Plot 2", frm.txtTreesPlot.Text)
+            frm.btnTreePrevPlot.PerformClick()
+            Assert.Equal("Plot 1", frm.txtTreesPlot.Text)
+            Dialogs.Answer()
+            frm.btnTreePrevPlot.PerformClick()
+            Assert.Equal("No plot found before current plot", Dialogs.Messages.Single())
+            frm.btnTreeNextPlot.PerformClick()
+            Assert.Equal("Plot 2", frm.txtTreesPlot.Text)
+        End Using
+        Assert.Equal(3L, TestDatabase.Scalar("select count(*) from Plots"))
+    End Sub
+
+    <Fact>
+    Public Sub ATimberTreeIsSplitAcrossClasses()
+        SetUp()
+        Using frm As frmMain = OpenWithLandOwner("Smith Farm")
+            AddProperty(frm, "12", "T83N", True)
+            AdminTests.SelectRow(frm.grdProperties, 0)
+            ' A timber property has one stand and one plot, so the button goes straight to its trees.
+            frm.btnPropStand.PerformClick()
+            Assert.True(frm.tabMain.Tabs("Tree").Selected)
+            FillTree(frm, 0, "WO", "16", "32", "PULP", "1", "")
+            CType(frm.pnlTrees.Controls(4), ComboBox).SelectedItem = "Split"
+            Dim frmSplit As frmTreeClassSplit = TestDatabase.GetPrivate(frm, "frmTreeClassSplit")
+            Assert.True(frmSplit.Visible)
+            frmSplit.Controls(1).Text = "60%"
+            frmSplit.Controls(3).Text = "40%"
+            frmSplit.itmSave.PerformClick()
+            Assert.Equal("PULP:60;SAW:40", frm.pnlTrees.Controls(8).Text)
+            Save(frm)
+        End Using
+        Assert.Equal("PULP:60;SAW:40", TestDatabase.Scalar("select ClassID from Trees"))
+    End Sub
+
 End Class
