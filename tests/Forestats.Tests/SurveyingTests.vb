@@ -349,4 +349,88 @@ Public Class SurveyingTests
         Assert.Equal("PULP:60;SAW:40", TestDatabase.Scalar("select ClassID from Trees"))
     End Sub
 
+    ''' <summary>
+    ''' Builds landowner, property, stand, plot and trees through MainIO; returns the landowner's key.
+    ''' </summary>
+    Public Shared Function BuildChain(ByVal oIO As MainIO, ByVal sName As String, ByVal iPlots As Integer) As Date
+        Dim drOwner As DataRow = oIO.LandOwnersRead().NewRow
+        drOwner("Name") = sName : drOwner("AddressLine1") = "1 Farm Rd" : drOwner("AddressLine2") = "" : drOwner("City") = "Ames"
+        drOwner("State") = "IA" : drOwner("PostalCode") = "50010" : drOwner("Phone") = "515-555-0000" : drOwner("EMailAddress") = ""
+        drOwner("Created") = New Date(1900, 1, 1)
+        Dim dtOwner As Date = CDate(oIO.LandOwnersSave(drOwner))
+        Dim drProperty As DataRow = oIO.PropertiesRead(dtOwner).NewRow
+        drProperty("Description") = "North" : drProperty("Section") = "12" : drProperty("Township") = "T83N" : drProperty("County") = "Story"
+        drProperty("Range") = "R24W" : drProperty("State") = "IA" : drProperty("LandOwner") = dtOwner : drProperty("Created") = New Date(1900, 1, 1) : drProperty("Timber") = False
+        Assert.Equal("", oIO.PropertiesSave(drProperty))
+        Dim dtProperty As Date = oIO.PropertiesRead(dtOwner).Rows(0)("Created")
+        Dim drStand As DataRow = oIO.StandsRead(dtProperty).NewRow
+        drStand("Name") = "Oak" : drStand("Description") = "" : drStand("Acreage") = 10 : drStand("ReadingDate") = Today : drStand("PrismFactor") = 10
+        drStand("Slope") = 0 : drStand("GPS") = "" : drStand("Property") = dtProperty : drStand("Created") = New Date(1900, 1, 1)
+        drStand("StandingTree") = True : drStand("PracticeID") = 0 : drStand("PracticeYear") = ""
+        Assert.Equal("", oIO.StandsSave(drStand))
+        Dim dtStand As Date = oIO.StandsRead(dtProperty).Rows(0)("Created")
+        For i As Integer = 1 To iPlots
+            Dim drPlot As DataRow = oIO.PlotsRead(dtStand).NewRow
+            drPlot("Notes") = "Plot " & i : drPlot("Stand") = dtStand : drPlot("Created") = New Date(1900, 1, 1)
+            Assert.Equal("", oIO.PlotsSave(drPlot))
+            Thread.Sleep(1100)
+        Next
+        For Each drPlot As DataRow In oIO.PlotsRead(dtStand).Rows
+            Dim dtTrees As DataTable = oIO.TreesRead(drPlot("Created"))
+            For Each oTree As Object() In New Object()() {New Object() {"WO", 14, 32D, "1", 2}, New Object() {"RM", 10, 16D, "2", 1}}
+                Dim drTree As DataRow = dtTrees.NewRow
+                drTree("SpeciesCode") = oTree(0) : drTree("DBH") = oTree(1) : drTree("Length") = oTree(2) : drTree("ClassID") = oTree(3) : drTree("Quantity") = oTree(4) : drTree("TenYear") = ""
+                dtTrees.Rows.Add(drTree)
+            Next
+            Assert.Equal("", oIO.TreesSave(drPlot("Created"), dtTrees))
+            ' Trees are keyed by their save time and row number.
+            Thread.Sleep(1100)
+        Next
+        Return dtOwner
+    End Function
+
+    <Fact>
+    Public Sub DeletingARecordTakesEverythingBelowItAndNothingElse()
+        SetUp()
+        Dim oIO As New MainIO
+        Dim dtKeep As Date = BuildChain(oIO, "Keep", 1)
+        Dim dtGone As Date = BuildChain(oIO, "Gone", 2)
+        Assert.Equal(6L, TestDatabase.Scalar("select count(*) from Trees"))
+        Assert.Equal("", oIO.LandOwnersDelete(dtGone))
+        Assert.Equal(New Object() {1L, 1L, 1L, 1L, 2L}, New Object() {TestDatabase.Scalar("select count(*) from LandOwners"), _
+            TestDatabase.Scalar("select count(*) from Properties"), TestDatabase.Scalar("select count(*) from Stands"), _
+            TestDatabase.Scalar("select count(*) from Plots"), TestDatabase.Scalar("select count(*) from Trees")})
+        Dim dtStand As Date = oIO.StandsRead(oIO.PropertiesRead(dtKeep).Rows(0)("Created")).Rows(0)("Created")
+        Assert.Equal("", oIO.StandsDelete(dtStand))
+        Assert.Equal(0L, TestDatabase.Scalar("select count(*) from Plots") + TestDatabase.Scalar("select count(*) from Trees"))
+    End Sub
+
+    <Fact>
+    Public Sub SaveRulesOfTheSurveyingChain()
+        SetUp()
+        Dim oIO As New MainIO
+        Dim dtOwner As Date = BuildChain(oIO, "Smith", 1)
+        Dim drOwner As DataRow = oIO.LandOwnersRead().Rows(0)
+        drOwner("Name") = " "
+        Assert.Equal("Error during save: Please verify name is entered", oIO.LandOwnersSave(drOwner))
+        drOwner("Name") = "Smith" : drOwner("PostalCode") = "5001"
+        Assert.Equal("Error during save: Please verify zip or postal codes is entered", oIO.LandOwnersSave(drOwner))
+        drOwner("State") = "ON" : drOwner("PostalCode") = "k1a 0b1" : drOwner("EMailAddress") = "no-at-sign"
+        Assert.Equal("Error during save: Please verify e-mail is entered correctly", oIO.LandOwnersSave(drOwner))
+
+        Dim drProperty As DataRow = oIO.PropertiesRead(dtOwner).Rows(0)
+        drProperty("Section") = ""
+        Assert.Equal("Error during save: Please verify section is entered", oIO.PropertiesSave(drProperty))
+        Dim drStand As DataRow = oIO.StandsRead(drProperty("Created")).Rows(0)
+        drStand("PracticeYear") = "123"
+        Assert.Equal("Error during save: Please verify practice year is valid", oIO.StandsSave(drStand))
+        Dim drPlot As DataRow = oIO.PlotsRead(drStand("Created")).Rows(0)
+        drPlot("Notes") = " "
+        Assert.Equal("Error during save: Please verify description is entered", oIO.PlotsSave(drPlot))
+        ' A changed record is found again by its Created key.
+        drPlot("Notes") = "Plot A"
+        Assert.Equal("", oIO.PlotsSave(drPlot))
+        Assert.Equal("Plot A", TestDatabase.Scalar("select Notes from Plots"))
+    End Sub
+
 End Class
