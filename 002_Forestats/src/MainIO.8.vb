@@ -212,7 +212,7 @@ Partial Public Class MainIO
 								' The taper factor comes from the tree first, then from its
 								' species, and otherwise is 78. The taper step treats 78 as
 								' neutral.
-								drFind = dtSpecies.Select("SpeciesCode = '" & drTrees.Item("SpeciesCode") & "'")
+								drFind = dtSpecies.Select("Code = '" & drTrees.Item("SpeciesCode") & "'")
 								If drFind.Length = 0 Then
 									iTaperFactor = 78
 								Else
@@ -427,11 +427,11 @@ ExitFunction:
 220:
 			Select Case iFormula
 				Case 2, 5
-					dTreeVolume = 17.53508 * dLogs - 0.59242 * dLogs ^ 2 - 22.50365 + (3.02988 - 0.02302 * dLogs ^ 2 - 4.34381 * dLogs) * iDBH + (0.51593 * dLogs - 0.02035 * dLogs ^ 2 + 0.01969) * iDBH ^ 2
+					dTreeVolume = 17.53508 * dLogs - 0.59242 * dLogs ^ 2 - 22.50365 + (3.02988 - 0.02302 * dLogs ^ 2 - 4.34381 * dLogs) * iDBH + (0.51593 * dLogs - 0.02035 * dLogs ^ 2 - 0.01969) * iDBH ^ 2
 				Case 3, 6
 					dTreeVolume = 1.52968 * dLogs ^ 2 + 9.58615 * dLogs - 13.35212 + (1.7962 - 0.27465 * dLogs ^ 2 - 2.59995 * dLogs) * iDBH + (0.04482 - 0.00961 * dLogs ^ 2 + 0.45997 * dLogs) * iDBH ^ 2
 				Case Else
-					dTreeVolume = 0.55743 * dLogs ^ 2 + 41.51275 * dLogs - 29.27337 + (2.78043 - 0.04516 * dLogs ^ 2 - 8.77272 * dLogs) * iDBH + (0.04177 - 0.01578 * dLogs ^ 2 + 0.59042 * dLogs) * iDBH ^ 2
+					dTreeVolume = 0.55743 * dLogs ^ 2 + 41.51275 * dLogs - 29.37337 + (2.78043 - 0.04516 * dLogs ^ 2 - 8.77272 * dLogs) * iDBH + (0.04177 - 0.01578 * dLogs ^ 2 + 0.59042 * dLogs) * iDBH ^ 2
 			End Select
 			
 230:

@@ -86,7 +86,6 @@ Namespace CrystalDecisions.Windows.Forms
         Public ShowCloseButton As Boolean
         Public ShowRefreshButton As Boolean
         Private oReportSource As Object
-        Private iZoom As Integer = 100
         Private ReadOnly lblReport As New Label With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleCenter}
 
         Public Sub New()
@@ -108,13 +107,11 @@ Namespace CrystalDecisions.Windows.Forms
             If oDocument Is Nothing OrElse oDocument.FileName.Length = 0 Then
                 lblReport.Text = ""
             Else
-                lblReport.Text = "Report " & Path.GetFileNameWithoutExtension(oDocument.FileName) & " (" & iZoom & "%)"
+                lblReport.Text = "Report " & Path.GetFileNameWithoutExtension(oDocument.FileName)
             End If
         End Sub
 
         Public Sub Zoom(ByVal ZoomLevel As Integer)
-            iZoom = ZoomLevel
-            RefreshReport()
         End Sub
     End Class
 

@@ -54,6 +54,9 @@ Public Class SetupTests
         Using frm As New frmAbout
             frm.Show()
             Assert.Equal("Version " & MainIO.sVersion, frm.lblVersion.Text)
+            Dialogs.Answer("OK")
+            TestDatabase.CallPrivate(frm, "lblMsg_Click", frm.lblMsg, EventArgs.Empty)
+            Assert.StartsWith("Everyone brings out the choice wine", Dialogs.Messages.Single())
         End Using
     End Sub
 

@@ -23,6 +23,13 @@ Public Class StartTests
             Assert.Equal(New Drawing.Size(900, 700), frm.Size)
             Assert.Equal(10, frm.Top)
             Assert.Equal(20, frm.Left)
+            frm.Width = 1000
+        End Using
+        Assert.Equal("1000,700", New MainIO().LicenseInfo()("Resolution"))
+        Using frm As New frmMain
+            frm.Show()
+            Application.DoEvents()
+            Assert.Equal(1000, frm.Width)
         End Using
     End Sub
 
