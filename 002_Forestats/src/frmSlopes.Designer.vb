@@ -21,11 +21,13 @@ Partial Public Class frmSlopes
 	'Do not modify it using the code editor.
 	Friend WithEvents grdSlopes As System.Windows.Forms.DataGrid
 	Friend WithEvents mnuSlopes As System.Windows.Forms.MainMenu
+	Friend WithEvents itmReset As System.Windows.Forms.MenuItem
 	Friend WithEvents itmClose As System.Windows.Forms.MenuItem
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmSlopes))
         Me.grdSlopes = New System.Windows.Forms.DataGrid
         Me.mnuSlopes = New System.Windows.Forms.MainMenu
+        Me.itmReset = New System.Windows.Forms.MenuItem
         Me.itmClose = New System.Windows.Forms.MenuItem
         CType(Me.grdSlopes, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -43,11 +45,16 @@ Partial Public Class frmSlopes
         '
         'mnuSlopes
         '
-        Me.mnuSlopes.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.itmClose})
+        Me.mnuSlopes.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.itmReset, Me.itmClose})
+        '
+        'itmReset
+        '
+        Me.itmReset.Index = 0
+        Me.itmReset.Text = "&Reset"
         '
         'itmClose
         '
-        Me.itmClose.Index = 0
+        Me.itmClose.Index = 1
         Me.itmClose.Text = "C&lose"
         '
         'frmSlopes

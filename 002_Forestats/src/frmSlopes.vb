@@ -35,6 +35,10 @@ handler:
         Me.Close()
     End Sub
 
+    Private Sub itmReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmReset.Click
+        SlopesReset()
+    End Sub
+
     Private Sub itmClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmClose.Click
         CallCloseForm()
     End Sub

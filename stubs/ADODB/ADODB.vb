@@ -219,7 +219,7 @@ Namespace ADODB
                 Next
                 oRows.Add(oValues)
             Loop
-            oFields = New Fields(Me)
+            oFields = New Fields
             For i As Integer = 0 To oReader.FieldCount - 1
                 oFields.Add(New Field(Me, i, oReader.GetName(i), sTypes(i)))
             Next
@@ -295,12 +295,7 @@ Namespace ADODB
     End Class
 
     Public Class Fields
-        Private ReadOnly oRecordset As Recordset
         Private ReadOnly oItems As New List(Of Field)
-
-        Friend Sub New(ByVal oOwner As Recordset)
-            oRecordset = oOwner
-        End Sub
 
         Friend Sub Add(ByVal oField As Field)
             oItems.Add(oField)

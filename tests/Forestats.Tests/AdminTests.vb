@@ -135,6 +135,9 @@ Public Class AdminTests
             frm.Show()
             Dim dtSlopes As DataTable = frm.grdSlopes.DataSource
             Assert.Equal(1.414D, dtSlopes.Select("Slope = 100")(0)("Factor"))
+            TestDatabase.Scalar("delete from Slopes where Slope = 100")
+            frm.itmReset.PerformClick()
+            Assert.Equal(10, CType(frm.grdSlopes.DataSource, DataTable).Rows.Count)
         End Using
     End Sub
 
