@@ -39,10 +39,7 @@ Public Class ReportingTests
     <Fact>
     Public Sub TheReportsTabRunsTheExtractListsTheReportsAndShowsOne()
         SurveyingTests.SetUp()
-        Using frm As frmMain = SurveyingTests.OpenWithLandOwner("Smith Farm")
-            SurveyingTests.AddProperty(frm, "12", "T83N")
-            SurveyingTests.AddStandAndPlot(frm)
-            frm.tabMain.Tabs("Tree").Selected = True
+        Using frm As frmMain = SurveyingTests.OpenOnTrees()
             SurveyingTests.FillTree(frm, 0, "WO", "14", "32", "1", "2", "")
             SurveyingTests.Save(frm)
             ' The reports are looked up beside the running program, here the test host.

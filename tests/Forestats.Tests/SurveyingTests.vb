@@ -249,6 +249,17 @@ Public Class SurveyingTests
     End Sub
 
     ''' <summary>
+    ''' A landowner with a property, a stand and a plot, entered on the tabs, and the Trees tab shown.
+    ''' </summary>
+    Public Shared Function OpenOnTrees() As frmMain
+        Dim frm As frmMain = OpenWithLandOwner("Smith Farm")
+        AddProperty(frm, "12", "T83N")
+        AddStandAndPlot(frm)
+        frm.tabMain.Tabs("Tree").Selected = True
+        Return frm
+    End Function
+
+    ''' <summary>
     ''' Fills one tree row on the Trees tab: nine panel controls a row.
     ''' </summary>
     Public Shared Sub FillTree(ByVal frm As frmMain, ByVal iRow As Integer, ByVal sSpecies As String, ByVal sDBH As String, ByVal sLength As String, ByVal sClass As String, ByVal sQuantity As String, ByVal sTenYear As String)
@@ -272,10 +283,7 @@ Public Class SurveyingTests
     <Fact>
     Public Sub TreesAreEnteredInsertedRemovedSavedAndReopened()
         SetUp()
-        Using frm As frmMain = OpenWithLandOwner("Smith Farm")
-            AddProperty(frm, "12", "T83N")
-            AddStandAndPlot(frm)
-            frm.tabMain.Tabs("Tree").Selected = True
+        Using frm As frmMain = OpenOnTrees()
             Assert.Equal("Plot 1", frm.txtTreesPlot.Text)
             FillTree(frm, 0, "WO", "14", "32", "2", "3", "1.5")
             ' Enter on the last row's ten-year growth opens a new row below.
@@ -305,10 +313,7 @@ Public Class SurveyingTests
     <Fact>
     Public Sub TreesScreenMovesToPreviousNextAndNewPlots()
         SetUp()
-        Using frm As frmMain = OpenWithLandOwner("Smith Farm")
-            AddProperty(frm, "12", "T83N")
-            AddStandAndPlot(frm)
-            frm.tabMain.Tabs("Tree").Selected = True
+        Using frm As frmMain = OpenOnTrees()
             frm.btnTreeNewPlot.PerformClick()
             Assert.Equal("Plot 2", frm.txtTreesPlot.Text)
             Thread.Sleep(1100)
