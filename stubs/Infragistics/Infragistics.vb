@@ -219,7 +219,6 @@ Namespace Infragistics.Win.UltraWinTabControl
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
-            If oSelected IsNot Nothing Then ShowTab(oSelected)
         End Sub
     End Class
 

@@ -49,8 +49,4 @@ Public Module TestDatabase
         Return oTarget.GetType().GetField(sName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(oTarget)
     End Function
 
-    Public Sub SetPrivate(ByVal oTarget As Object, ByVal sName As String, ByVal oValue As Object)
-        oTarget.GetType().GetField(sName, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(oTarget, oValue)
-    End Sub
-
 End Module
