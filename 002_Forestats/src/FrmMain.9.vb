@@ -55,6 +55,8 @@ Partial Public Class frmMain
 
 		iPractices_ID = 0
 
+		' Mono's DataGrid locks for good when its bound table gets a first row; the reset binds it again.
+		If dtStands.Rows.Count = 0 Then grdStands.DataSource = Nothing
 		' A date in txtStandCreated means a stand is loaded, and its Created value is used as the
 		' row key.
 		If IsDate(txtStandCreated.Text) Then
@@ -406,6 +408,8 @@ Err_Renamed:
 			PlotInitial()
 			grdPlots.Visible = False
 		Else
+			' Shown before a row is selected: Mono's DataGrid cannot hide an edit box opened while it is hidden.
+			grdPlots.Visible = True
 			Dim iIndex As Integer = grdPlots.CurrentRowIndex
 			grdPlots.UnSelect(iIndex)
 			If IsDate(dtPlotSelect) Then
@@ -422,7 +426,6 @@ Err_Renamed:
 			Else
 				PlotInitial()
 			End If
-			grdPlots.Visible = True
 		End If
 
 
@@ -586,6 +589,8 @@ Err_Renamed:
 			Exit Function
 		End If
 
+		' Mono's DataGrid locks for good when its bound table gets a first row; the reset binds it again.
+		If dtPlots.Rows.Count = 0 Then grdPlots.DataSource = Nothing
 		If IsDate(txtPlotCreated.Text) Then
 
 			' Created acts as the plot key, as it does for stands.

@@ -460,6 +460,8 @@ perror:
         If dtLandOwners.Rows.Count = 0 Then
             grdLandOwners.Visible = False
         Else
+            ' Shown before a row is selected: Mono's DataGrid cannot hide an edit box opened while it is hidden.
+            grdLandOwners.Visible = True
             Dim iLoop As Integer
             iLoop = grdLandOwners.CurrentRowIndex
             ' Drops the grid's default selection before the saved landowner's row is looked up and
@@ -479,7 +481,6 @@ perror:
                 dtLOSelect = #1/1/1900#
                 Call LandOwnerInitial()
             End If
-            grdLandOwners.Visible = True
         End If
 
         ' Delete, Cancel and the Property button appear only once the fields show a saved record,

@@ -99,6 +99,8 @@ Partial Public Class frmMain
       Dim aryFoundRows() As DataRow
       Dim drResults As DataRow
 
+      ' Mono's DataGrid locks for good when its bound table gets a first row; the reset binds it again.
+      If dtLandOwners.Rows.Count = 0 Then grdLandOwners.DataSource = Nothing
       ' An existing owner is found by matching its Created text against the table. When the
       ' Created box holds no date, a new row is always added.
       If IsDate(txtLOCreated.Text) Then
@@ -365,6 +367,8 @@ ERROR_RTN:
       If dtProperties.Rows.Count = 0 Then
          grdProperties.Visible = False
       Else
+         ' Shown before a row is selected: Mono's DataGrid cannot hide an edit box opened while it is hidden.
+         grdProperties.Visible = True
          iRow = grdProperties.CurrentRowIndex
          grdProperties.UnSelect(iRow)
          If IsDate(dtPropSelect) Then
@@ -381,7 +385,6 @@ ERROR_RTN:
          Else
             PropertyInitial()
          End If
-         grdProperties.Visible = True
       End If
 
       If IsDate(txtPropCreated.Text) Then

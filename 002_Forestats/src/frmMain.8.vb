@@ -63,6 +63,8 @@ Partial Public Class frmMain
 
         'Get the information from the text boxes, and any selections and enter into
         'the dataset
+        ' Mono's DataGrid locks for good when its bound table gets a first row; the reset binds it again.
+        If dtProperties.Rows.Count = 0 Then grdProperties.DataSource = Nothing
         If IsDate(txtPropCreated.Text) Then
             ' The filter compares the Created column with the text box contents, so a match
             ' depends on that text parsing to the stored date. When nothing matches, a new row is
@@ -492,6 +494,8 @@ ErrHandler:
             StandInitial()
             grdStands.Visible = False
         Else
+            ' Shown before a row is selected: Mono's DataGrid cannot hide an edit box opened while it is hidden.
+            grdStands.Visible = True
             iRow = Me.grdStands.CurrentRowIndex
             ' Clears the old highlight before trying to reselect the remembered stand.
             Me.grdStands.UnSelect(iRow)
@@ -511,7 +515,6 @@ ErrHandler:
             Else
                 StandInitial()
             End If
-            grdStands.Visible = True
         End If
 
         ' txtStandCreated holds a date only after a stand was loaded, so this tells a loaded stand

@@ -158,6 +158,8 @@ Public Class frmPractices
             ' A new row holds ID 0 until a successful save reloads the table.
             drPractices("PracticeID") = 0
             drPractices("Practice") = txtPractice.Text
+            ' Mono's DataGrid locks for good when its bound table gets a first row; the reset binds it again.
+            If dtPractices.Rows.Count = 0 Then grdPractices.DataSource = Nothing
             dtPractices.Rows.Add(drPractices)
         Else
             drPractices = drArray(0)

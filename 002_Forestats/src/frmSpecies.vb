@@ -95,6 +95,8 @@ Public Class frmSpecies
 				drSpecies("Code") = txtCode.Text
 				drSpecies("Description") = txtDescription.Text
 				drSpecies("TaperFactor") = cmbTaperFactor.Text
+				' Mono's DataGrid locks for good when its bound table gets a first row; the reset binds it again.
+				If dtSpecies.Rows.Count = 0 Then grdSpecies.DataSource = Nothing
 				dtSpecies.Rows.Add(drSpecies)
 			Else
 				drSpecies = drFind(0)

@@ -143,6 +143,8 @@ Public Class frmTreeClasses
             ' The percentage is taken as the combo's text, one of "0" to "100".
             drTreeClasses("DeductionPercentage") = cmbDeduction.Text
             drTreeClasses("Timber") = bTimber
+            ' Mono's DataGrid locks for good when its bound table gets a first row; the reset binds it again.
+            If dtTreeClasses.Rows.Count = 0 Then grdTreeClasses.DataSource = Nothing
             dtTreeClasses.Rows.Add(drTreeClasses)
         Else
             'Set the updated record's values - Update.

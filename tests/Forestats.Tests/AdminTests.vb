@@ -28,6 +28,8 @@ Public Class AdminTests
             Assert.Equal("Code already present", AddSpecies(frm, "WO", "Again", "78"))
             frm.itmReset.PerformClick()
 
+            SelectRow(frm.grdSpecies, 1)
+            Assert.Equal("WO", frm.txtCode.Text)
             SelectRow(frm.grdSpecies, 0)
             Assert.Equal("AB", frm.txtCode.Text)
             Dialogs.Answer("Yes")
@@ -63,6 +65,8 @@ Public Class AdminTests
             Assert.Equal("Class already present", AddClass(frm, "SAW", "Again", "0", True))
             frm.itmReset.PerformClick()
 
+            SelectRow(frm.grdTreeClasses, 1)
+            Assert.Equal("SAW", frm.txtClassID.Text)
             SelectRow(frm.grdTreeClasses, 0)
             Assert.Equal("CULL", frm.txtClassID.Text)
             Dialogs.Answer("Yes")
@@ -104,6 +108,8 @@ Public Class AdminTests
             Assert.Equal("Practice must be entered", frm.PracticesSaveRtn())
             frm.itmReset.PerformClick()
 
+            SelectRow(frm.grdPractices, 1)
+            Assert.Equal("Thinning", frm.txtPractice.Text)
             SelectRow(frm.grdPractices, 0)
             Assert.Equal("Clearcut", frm.txtPractice.Text)
             Dialogs.Answer("Yes")

@@ -73,14 +73,15 @@ Public Class SurveyingTests
     <Fact>
     Public Sub LandOwnersAreAddedPickedChangedSearchedAndDeleted()
         SetUp()
-        ' Under Mono a grid bound to an empty table stops following its current row once a row is
-        ' added to it, so the first landowner is entered in a window of its own.
         Using frm As frmMain = OpenWithLandOwner("Smith Farm")
             Assert.True(IsDate(frm.txtLOCreated.Text))
             Assert.True(frm.tabMain.Tabs("Property").Enabled)
-        End Using
-        Using frm As frmMain = OpenWithLandOwner("Jones Woods")
+            frm.itmCancel.PerformClick()
+            FillLandOwner(frm, "Jones Woods")
+            Save(frm)
             Assert.Equal(2, CType(frm.grdLandOwners.DataSource, DataTable).Rows.Count)
+            ' No edit box is left in the grid showing another landowner over Jones Woods' row.
+            Assert.All(frm.grdLandOwners.Controls.OfType(Of TextBox).Where(Function(t) t.Visible), Sub(t) Assert.Equal("Jones Woods", t.Text))
             frm.itmCancel.PerformClick()
             Assert.Equal("", frm.txtLOName.Text)
             Dialogs.Answer()
@@ -163,6 +164,8 @@ Public Class SurveyingTests
             Assert.Contains("R24W", frm.cmbPropRange.Items.Cast(Of String))
 
             frm.itmReset.PerformClick()
+            AdminTests.SelectRow(frm.grdProperties, 1)
+            Assert.Equal("13", frm.txtPropSection.Text)
             AdminTests.SelectRow(frm.grdProperties, 0)
             Assert.Equal("12", frm.txtPropSection.Text)
             Dialogs.Answer("Yes")
@@ -240,6 +243,8 @@ Public Class SurveyingTests
             Save(frm)
             Assert.Equal(2L, TestDatabase.Scalar("select count(*) from Plots"))
 
+            AdminTests.SelectRow(frm.grdPlots, 1)
+            Assert.Equal("Plot 2", frm.txtPlotNotes.Text)
             AdminTests.SelectRow(frm.grdPlots, 0)
             Assert.Equal("Plot 1", frm.txtPlotNotes.Text)
             Dialogs.Answer("Yes")
