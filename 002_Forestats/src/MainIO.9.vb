@@ -352,7 +352,7 @@ DamnErrorHandler:
         If Not EstablishRemoteConnection(sLocation) Then Exit Function
 
         'Ensure both databases are the same version
-130:        If Not SyncCheckVersion() Then Exit Function
+130:        If Not SyncCheckVersion() Then CloseRemoteConnection() : Exit Function
 
         'Sync the owners
 200:        slResults.Add("LandOwner", SyncLandOwner())

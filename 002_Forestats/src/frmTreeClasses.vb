@@ -363,4 +363,17 @@ Public Class frmTreeClasses
         cmbTextChanged(sender)
     End Sub
 
+    Private Sub txtClassID_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtClassID.TextChanged
+        bChange = True
+    End Sub
+    Private Sub txtDescription_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDescription.TextChanged
+        bChange = True
+    End Sub
+    Private Sub cmbDeduction_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbDeduction.SelectedIndexChanged
+        bChange = True
+    End Sub
+    Private Sub chkTimber_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkTimber.CheckedChanged
+        bChange = True
+    End Sub
+
 End Class

@@ -77,6 +77,10 @@ Public Class AdminTests
             Assert.Equal("SAW", frm.txtClassID.Text)
             frm.txtDescription.Text = "Saw logs"
             frm.cmbDeduction.SelectedItem = "15"
+            ' New asks before dropping the change; No keeps it on screen.
+            Dialogs.Answer("No")
+            frm.itmCancel.PerformClick()
+            Assert.Equal("Changes have been made.  Do you wish to save them before continuing?", Dialogs.Messages.Single())
             Assert.Equal("", frm.TreeClassesSaveRtn())
         End Using
         Dim dtClasses As DataTable = New MainIO().TreeClassesRead()

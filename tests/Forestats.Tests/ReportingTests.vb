@@ -55,14 +55,21 @@ Public Class ReportingTests
                 Assert.Contains("Board Feet By Species", frm.cmbReports.Items.Cast(Of String))
                 frm.cmbReports.SelectedItem = "Comprehensive"
                 frm.btnReports.PerformClick()
+                Assert.Equal("Comprehensive.rpt", Path.GetFileName(CType(frm.vwrReports.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).FileName))
+                Assert.True(frm.vwrReports.Visible)
+
+                ' A timber property lists the timber layouts alone.
+                SurveyingTests.AddProperty(frm, "13", "T84N", True)
+                AdminTests.SelectRow(frm.grdProperties, 1)
+                frm.tabMain.Tabs("Report").Selected = True
+                Assert.Equal(New String() {"Timber_Volume"}, frm.cmbReports.Items.Cast(Of String).ToArray())
+                frm.btnReports.PerformClick()
+                Assert.Equal("Timber_Volume.rpt", Path.GetFileName(CType(frm.vwrReports.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).FileName))
             Finally
                 For Each sReport As String In sReports
                     File.Delete(Path.Combine(sHost, Path.GetFileName(sReport)))
                 Next
             End Try
-            Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = frm.vwrReports.ReportSource
-            Assert.Equal("Comprehensive.rpt", Path.GetFileName(rpt.FileName))
-            Assert.True(frm.vwrReports.Visible)
         End Using
     End Sub
 
@@ -131,16 +138,24 @@ Public Class ReportingTests
     Public Sub SynchronizeRefusesAFolderWithoutADatabaseAndADatabaseOfAnotherVersion()
         SurveyingTests.SetUp()
         Dim sRemote As String = Directory.CreateDirectory("remote").FullName
+        Dim sGood As String = Directory.CreateDirectory("good").FullName
+        TestDatabase.Build(Path.Combine(sGood, "ForeSTats.mdb"))
         Using frm As New frmSynchronize
             frm.txtLocation.Text = sRemote
             Assert.False(TestDatabase.CallPrivate(frm, "FolderCheck"))
+            TestDatabase.Build(Path.Combine(sRemote, "ForeSTats.mdb"))
+            TestDatabase.Scalar("update Version set Version = '2.020'", Path.Combine(sRemote, "ForeSTats.mdb"))
+            Assert.True(TestDatabase.CallPrivate(frm, "FolderCheck"))
+            Dialogs.Answer("OK")
+            frm.itmSynchronize.PerformClick()
+            Assert.Equal("Error with Synchronization", Dialogs.Messages.Single())
+            ' A good folder chosen next in the same form is synchronised.
+            frm.txtLocation.Text = sGood
+            Assert.True(TestDatabase.CallPrivate(frm, "FolderCheck"))
+            Dialogs.Answer("OK")
+            frm.itmSynchronize.PerformClick()
+            Assert.Equal("Synchronization Completed", Dialogs.Messages.Single())
         End Using
-        Dim sRemoteDb As String = Path.Combine(sRemote, "ForeSTats.mdb")
-        TestDatabase.Build(sRemoteDb)
-        TestDatabase.Scalar("update Version set Version = '2.020'", sRemoteDb)
-        Assert.Null(New MainIO().Synchronize(sRemoteDb))
-        TestDatabase.Scalar("update Version set Version = '2.021'", sRemoteDb)
-        Assert.NotNull(New MainIO().Synchronize(sRemoteDb))
     End Sub
 
     <Fact>

@@ -350,6 +350,8 @@ Public Class SurveyingTests
             CType(frm.pnlTrees.Controls(4), ComboBox).SelectedItem = "Split"
             Dim frmSplit As frmTreeClassSplit = TestDatabase.GetPrivate(frm, "frmTreeClassSplit")
             Assert.True(frmSplit.Visible)
+            ' The window leaves room for its Save and Close menu (Mono draws none on a tool window).
+            Assert.True(frmSplit.Height - frmSplit.ClientSize.Height > SystemInformation.CaptionHeight + SystemInformation.MenuHeight)
             frmSplit.Controls(1).Text = "60%"
             frmSplit.Controls(3).Text = "40%"
             frmSplit.itmSave.PerformClick()
