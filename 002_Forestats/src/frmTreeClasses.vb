@@ -258,6 +258,11 @@ Public Class frmTreeClasses
             If Response = MsgBoxResult.No Then
                 Exit Sub
             End If
+            Dim sMsg As String = TreeClassesSaveRtn()
+            If Len(Trim(sMsg)) > 0 Then
+                MsgBox(sMsg, MsgBoxStyle.Critical, "Change Notification")
+                Exit Sub
+            End If
         End If
 
         Call TreeClassesReset()

@@ -81,7 +81,10 @@ Public Class AdminTests
             Dialogs.Answer("No")
             frm.itmCancel.PerformClick()
             Assert.Equal("Changes have been made.  Do you wish to save them before continuing?", Dialogs.Messages.Single())
-            Assert.Equal("", frm.TreeClassesSaveRtn())
+            ' Yes saves the change, then clears the form for a new class.
+            Dialogs.Answer("Yes")
+            frm.itmCancel.PerformClick()
+            Assert.Equal("", frm.txtClassID.Text)
         End Using
         Dim dtClasses As DataTable = New MainIO().TreeClassesRead()
         Dim drClass As DataRow = dtClasses.Rows.Cast(Of DataRow).Single()
