@@ -401,7 +401,7 @@ Err_Renamed:
 		grdPlots.ReadOnly = True
 
 		dtPlots = oIO.PlotsRead(dtStandSelect)
-		grdPlots.DataSource = dtPlots
+		GridDataSource(grdPlots, dtPlots)
 		PlotsSetGrid()
 
 		If dtPlots.Rows.Count = 0 Then

@@ -153,6 +153,15 @@ Partial Public Class frmMain
             Call ProcessEnter(pnlTrees.Controls.IndexOf(oCombo))
         End If
     End Sub
+    ' Mono's DataGrid keeps its selected rows across a new DataSource, to fail on a later click: they are unselected first.
+    Private Sub GridDataSource(ByVal grd As DataGrid, ByVal dtSource As DataTable)
+        If grd.DataSource IsNot Nothing AndAlso grd.DataSource IsNot dtSource Then
+            For iRow As Integer = 0 To grd.BindingContext(grd.DataSource).Count - 1
+                grd.UnSelect(iRow)
+            Next
+        End If
+        grd.DataSource = dtSource
+    End Sub
     Private Sub itmScrnSynchronize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmScrnSynchronize.Click
         Call CallSynchronizeForm()
     End Sub
@@ -451,7 +460,7 @@ perror:
 
         dtLandOwners = oIO.LandOwnersRead()
 
-        grdLandOwners.DataSource = dtLandOwners
+        GridDataSource(grdLandOwners, dtLandOwners)
         Call LandOwnersSetGrid()
         ' Clears the edit fields first, so only a row matched below refills them.
         Call LandOwnerInitial()
@@ -637,7 +646,7 @@ perror:
         itmCancel.Visible = False
         bChange = False
         ' Rebinds the grid to the table last read, so it lists the current landowners.
-        grdLandOwners.DataSource = dtLandOwners
+        GridDataSource(grdLandOwners, dtLandOwners)
     End Sub
 
 #End Region

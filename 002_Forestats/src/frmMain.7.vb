@@ -326,10 +326,10 @@ ERROR_RTN:
 
          Dim dt As New DataTable
          dt = oIO.LandOwnersSearch(sFilter)
-         grdLandOwners.DataSource = dt
+         GridDataSource(grdLandOwners, dt)
       Else
          ' With every search field blank, the grid shows the full land-owner table again.
-         grdLandOwners.DataSource = dtLandOwners
+         GridDataSource(grdLandOwners, dtLandOwners)
       End If
    End Sub
 
@@ -359,7 +359,7 @@ ERROR_RTN:
 
       Dim iRow As Integer
       dtProperties = oIO.PropertiesRead(dtLOSelect)
-      grdProperties.DataSource = dtProperties
+      GridDataSource(grdProperties, dtProperties)
       PropertiesSetGrid()
       PropertyInitial()
 

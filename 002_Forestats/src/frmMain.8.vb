@@ -485,7 +485,7 @@ ErrHandler:
         Dim iRow As Integer
 
         Me.dtStands = oIO.StandsRead(dtPropSelect)
-        grdStands.DataSource = Me.dtStands
+        GridDataSource(grdStands, Me.dtStands)
         ' Runs after DataSource is set. The column indexes in StandsSetGrid assume the column
         ' order of the table StandsRead returns.
         StandsSetGrid()

@@ -253,6 +253,64 @@ Public Class SurveyingTests
         Assert.Equal("Plot 2", TestDatabase.Scalar("select group_concat(Notes) from Plots"))
     End Sub
 
+    <Fact>
+    Public Sub GridsKeepNoSelectionFromALongerTableShownBefore()
+        SetUp()
+        ' Smith B has three properties, the last of them three stands, the last of those three plots;
+        ' Smith A two of each. Each record's Created key is a second of its own.
+        Dim sInserts As String() = {"insert into Properties values ('IA', 'Story', 'T{2}', 'R24W', '{2}', 'North', '{1}', '{0}', '{0}', 0)", _
+            "insert into Stands values ('', 40, '2026-01-{3:00} 00:00:00', 10, 0, '', '{0}', '{0}', '{1}', 1, 'Stand {2}', 0, '')", _
+            "insert into Plots values ('Plot {2}', '{1}', '{0}', '{0}')"}
+        Dim dtKey As Date = New Date(2026, 1, 1)
+        For Each oOwner As Object() In New Object()() {New Object() {"Jones", 0}, New Object() {"Smith A", 2}, New Object() {"Smith B", 3}}
+            dtKey = dtKey.AddSeconds(1)
+            TestDatabase.Scalar(String.Format("insert into LandOwners values ('{1}', '1 Farm Rd', '', 'Ames', 'IA', '50010', '515-555-0000', '', '{0:yyyy-MM-dd HH:mm:ss}', '{0:yyyy-MM-dd HH:mm:ss}')", dtKey, oOwner(0)))
+            For Each sInsert As String In sInserts
+                Dim sParent As String = dtKey.ToString("yyyy-MM-dd HH:mm:ss")
+                For i As Integer = 1 To oOwner(1)
+                    dtKey = dtKey.AddSeconds(1)
+                    TestDatabase.Scalar(String.Format(sInsert, dtKey.ToString("yyyy-MM-dd HH:mm:ss"), sParent, i, 10 - i))
+                Next
+            Next
+        Next
+        Using frm As New frmMain
+            frm.Show()
+            Application.DoEvents()
+            Dim sTabs As String() = {"LandOwner", "Property", "Stand", "Plot"}
+            Dim grdTabs As DataGrid() = {frm.grdLandOwners, frm.grdProperties, frm.grdStands, frm.grdPlots}
+            frm.tabMain.Tabs("LandOwner").Selected = True
+            ClickRow(frm.grdLandOwners, 2)
+            ' Search narrows the landowners to the two Smiths.
+            frm.itmCancel.PerformClick()
+            frm.txtLOName.Text = "Smith"
+            frm.btnLOSearch.PerformClick()
+            ClickRow(frm.grdLandOwners, 1)
+            Assert.Equal("Smith B", frm.txtLOName.Text)
+            For i As Integer = 1 To 3
+                frm.tabMain.Tabs(sTabs(i)).Selected = True
+                ClickRow(grdTabs(i), 2)
+            Next
+            Assert.Equal("Plot 3", frm.txtPlotNotes.Text)
+            ' Each grid then shows Smith A's shorter tables.
+            Dim txtPicked As TextBox() = {frm.txtLOName, frm.txtPropSection, frm.txtStandName, frm.txtPlotNotes}
+            Dim sPicked As String() = {"Smith A", "2", "Stand 2", "Plot 2"}
+            For i As Integer = 0 To 3
+                frm.tabMain.Tabs(sTabs(i)).Selected = True
+                ClickRow(grdTabs(i), 1)
+                Assert.Equal(sPicked(i), txtPicked(i).Text)
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A mouse click on a row: the grid's own mouse-down, then the form's Click handler.
+    ''' </summary>
+    Private Shared Sub ClickRow(ByVal grd As DataGrid, ByVal iRow As Integer)
+        Dim rCell As Drawing.Rectangle = grd.GetCellBounds(iRow, 0)
+        TestDatabase.CallPrivate(grd, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, rCell.X + 2, rCell.Y + 2, 0))
+        AdminTests.SelectRow(grd, iRow)
+    End Sub
+
     ''' <summary>
     ''' A landowner with a property, a stand and a plot, entered on the tabs, and the Trees tab shown.
     ''' </summary>
