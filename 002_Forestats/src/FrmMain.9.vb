@@ -413,7 +413,7 @@ Err_Renamed:
 			Dim iIndex As Integer = grdPlots.CurrentRowIndex
 			grdPlots.UnSelect(iIndex)
 			If IsDate(dtPlotSelect) Then
-				For iIndex = 0 To grdPlots.VisibleRowCount - 1
+				For iIndex = 0 To dtPlots.Rows.Count - 1
 					' Column 2 holds the plot's Created date. This reselects the plot chosen
 					' before the reload; if it is not found, no row is selected.
 					If dtPlotSelect = grdPlots.Item(iIndex, 2) Then

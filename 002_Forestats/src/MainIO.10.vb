@@ -89,7 +89,7 @@ Err_sync:
             .LockType = ADODB.LockTypeEnum.adLockOptimistic
         End With
         LclLndOwnersRS = oConn.Execute("select * from LandOwners order by Created;")
-210:    LclLndOwnersRS.MoveFirst()
+210:    If Not LclLndOwnersRS.EOF Then LclLndOwnersRS.MoveFirst()
         Do While Not LclLndOwnersRS.EOF
 220:        RmtLndOwnersRS = New ADODB.Recordset
             With RmtLndOwnersRS
@@ -97,9 +97,8 @@ Err_sync:
                 .CursorType = ADODB.CursorTypeEnum.adOpenDynamic
                 .LockType = ADODB.LockTypeEnum.adLockOptimistic
             End With
-            ' The # delimiters make Created an Access-style date literal. The value is turned into
-            ' text using the machine's date format.
-            RmtLndOwnersRS = oRemoteConn.Execute("select * from LandOwners where Created = #" & LclLndOwnersRS.Fields("Created").Value & "#;")
+            ' The # delimiters make Created an Access-style date literal, written month first.
+            RmtLndOwnersRS = oRemoteConn.Execute("select * from LandOwners where Created = #" & SqlDate(LclLndOwnersRS.Fields("Created").Value) & "#;")
 230:        If RmtLndOwnersRS.EOF Then
                 ' The owner exists only locally, so it is copied to the remote side with its own
                 ' Created and LastUpdate. Keeping Created lets later runs match the two rows.
@@ -134,7 +133,7 @@ Err_sync:
                                        "', Phone = '" & SqlText(LclLndOwnersRS.Fields("Phone").Value) & _
                                        "', EmailAddress = '" & SqlText(LclLndOwnersRS.Fields("EmailAddress").Value) & _
                                        "', LastUpdate = '" & LclLndOwnersRS.Fields("LastUpdate").Value & _
-                                       "' where Created = #" & LclLndOwnersRS.Fields("Created").Value & "#;"
+                                       "' where Created = #" & SqlDate(LclLndOwnersRS.Fields("Created").Value) & "#;"
                         .Execute()
                     End With
                     irecords += 1
@@ -157,7 +156,7 @@ Err_sync:
                                        "', Phone = '" & SqlText(RmtLndOwnersRS.Fields("Phone").Value) & _
                                        "', EmailAddress = '" & SqlText(RmtLndOwnersRS.Fields("EmailAddress").Value) & _
                                        "', LastUpdate = '" & RmtLndOwnersRS.Fields("LastUpdate").Value & _
-                                       "' where Created = #" & RmtLndOwnersRS.Fields("Created").Value & "#;"
+                                       "' where Created = #" & SqlDate(RmtLndOwnersRS.Fields("Created").Value) & "#;"
                         .Execute()
                     End With
                     irecords += 1
@@ -188,7 +187,7 @@ Err_sync:
                 .CursorType = ADODB.CursorTypeEnum.adOpenDynamic
                 .LockType = ADODB.LockTypeEnum.adLockOptimistic
             End With
-            LclLndOwnersRS = oConn.Execute("select * from LandOwners where Created = #" & RmtLndOwnersRS.Fields("Created").Value & "#;")
+            LclLndOwnersRS = oConn.Execute("select * from LandOwners where Created = #" & SqlDate(RmtLndOwnersRS.Fields("Created").Value) & "#;")
 330:        If LclLndOwnersRS.EOF Then
                 oCmd = New ADODB.Command
                 With oCmd

@@ -59,7 +59,7 @@ Partial Public Class MainIO
       oRsr.LockType = LockTypeEnum.adLockOptimistic
       ' Parcels are matched across the two databases only by their Created value, so two parcels
       ' sharing a Created stamp are treated as one record.
-      oRsr = oRemoteConn.Execute("select * from Properties where Created = #" & oRst.Fields("Created").Value & "#;")
+      oRsr = oRemoteConn.Execute("select * from Properties where Created = #" & SqlDate(oRst.Fields("Created").Value) & "#;")
 230:  If oRsr.EOF Then
         'insert lokal ke server
         oCmd = New ADODB.Command
@@ -103,7 +103,7 @@ Partial Public Class MainIO
                         & "', Range = '" & SyncSqlText(oRst.Fields("Range").Value) _
                         & "', State = '" & SyncSqlText(oRst.Fields("State").Value) _
                         & "', Timber = " & oRst.Fields("Timber").Value _
-                        & " where Created = #" & oRst.Fields("Created").Value & "#;"
+                        & " where Created = #" & SqlDate(oRst.Fields("Created").Value) & "#;"
                .Execute()
 
                iCount = iCount + 1
@@ -127,7 +127,7 @@ Partial Public Class MainIO
                         & "', Range = '" & SyncSqlText(oRsr.Fields("Range").Value) _
                         & "', State = '" & SyncSqlText(oRsr.Fields("State").Value) _
                         & "', Timber = " & oRsr.Fields("Timber").Value _
-                        & " where Created = #" & oRsr.Fields("Created").Value & "#;"
+                        & " where Created = #" & SqlDate(oRsr.Fields("Created").Value) & "#;"
                .Execute()
 
                iCount = iCount + 1
@@ -159,7 +159,7 @@ Partial Public Class MainIO
       oRst.CursorLocation = CursorLocationEnum.adUseClient
       oRst.CursorType = CursorTypeEnum.adOpenDynamic
       oRst.LockType = LockTypeEnum.adLockOptimistic
-      oRst = oConn.Execute("select * from Properties where Created = #" & oRsr.Fields("Created").Value & "#;")
+      oRst = oConn.Execute("select * from Properties where Created = #" & SqlDate(oRsr.Fields("Created").Value) & "#;")
 
 330:  If oRst.EOF Then
         'insert dari server ke lokal

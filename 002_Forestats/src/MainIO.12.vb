@@ -38,7 +38,7 @@ Partial Public Class MainIO
             oDescRemote.LockType = ADODB.LockTypeEnum.adLockOptimistic
             ' Created is the only key that matches a stand across the two databases, so it must be
             ' unique per stand. The updates below never rewrite it.
-            oDescRemote = oRemoteConn.Execute("select * from Stands where Created = #" & oDesc.Fields("Created").Value & "#;")
+            oDescRemote = oRemoteConn.Execute("select * from Stands where Created = #" & SqlDate(oDesc.Fields("Created").Value) & "#;")
 230:         If oDescRemote.EOF Then
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oRemoteConn
@@ -47,10 +47,10 @@ Partial Public Class MainIO
                 oCmd.CommandType = 1
                 oCmd.CommandText = "insert into Stands " & _
                 "(Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property,StandingTree,Name,PracticeID,PracticeYear) " & _
-                "values ('" & QuoteSql(oDesc.Fields("Description").Value) & "'," & oDesc.Fields("Acreage").Value & ",'" & _
-                oDesc.Fields("ReadingDate").Value & "'," & oDesc.Fields("PrismFactor").Value & "," & oDesc.Fields("Slope").Value & _
+                "values ('" & QuoteSql(oDesc.Fields("Description").Value) & "'," & SqlNumber(oDesc.Fields("Acreage").Value) & ",'" & _
+                oDesc.Fields("ReadingDate").Value & "'," & SqlNumber(oDesc.Fields("PrismFactor").Value) & "," & SqlNumber(oDesc.Fields("Slope").Value) & _
                 ",'" & QuoteSql(oDesc.Fields("GPS").Value) & "','" & oDesc.Fields("Created").Value & "','" & oDesc.Fields("LastUpdate").Value & "','" & _
-                QuoteSql(oDesc.Fields("Property").Value) & "'," & oDesc.Fields("StandingTree").Value & ",'" & QuoteSql(oDesc.Fields("Name").Value) & "'," & oDesc.Fields("PracticeID").Value & ",'" & QuoteSql(oDesc.Fields("PracticeYear").Value) & "');"
+                QuoteSql(oDesc.Fields("Property").Value) & "'," & oDesc.Fields("StandingTree").Value & ",'" & QuoteSql(oDesc.Fields("Name").Value) & "'," & SqlNumber(oDesc.Fields("PracticeID").Value) & ",'" & QuoteSql(oDesc.Fields("PracticeYear").Value) & "');"
                 oCmd.Execute()
                 SyncStand += 1
             Else
@@ -61,19 +61,19 @@ Partial Public Class MainIO
                     oCmd.CommandType = 1
                     oCmd.CommandText = "Update Stands set " & _
                     "Description = '" & QuoteSql(oDesc.Fields("Description").Value) & "'," & _
-                    " Acreage = " & oDesc.Fields("Acreage").Value & "," & _
+                    " Acreage = " & SqlNumber(oDesc.Fields("Acreage").Value) & "," & _
                     " ReadingDate = '" & oDesc.Fields("ReadingDate").Value & "'," & _
-                    " PrismFactor = " & oDesc.Fields("PrismFactor").Value & "," & _
-                    " Slope = " & oDesc.Fields("Slope").Value & "," & _
+                    " PrismFactor = " & SqlNumber(oDesc.Fields("PrismFactor").Value) & "," & _
+                    " Slope = " & SqlNumber(oDesc.Fields("Slope").Value) & "," & _
                     " GPS = '" & QuoteSql(oDesc.Fields("GPS").Value) & "'," & _
                     " Property = '" & QuoteSql(oDesc.Fields("Property").Value) & "'," & _
                     " LastUpdate = '" & oDesc.Fields("LastUpdate").Value & "'," & _
                     " StandingTree = " & oDesc.Fields("StandingTree").Value & "," & _
                     " Name = '" & QuoteSql(oDesc.Fields("Name").Value) & "'," & _
-                    " PracticeID = " & oDesc.Fields("PracticeID").Value & "," & _
+                    " PracticeID = " & SqlNumber(oDesc.Fields("PracticeID").Value) & "," & _
                     " PracticeYear = '" & QuoteSql(oDesc.Fields("PracticeYear").Value) & "'" & _
                     " where Created = #" & _
-                    oDesc.Fields("Created").Value & "#;"
+                    SqlDate(oDesc.Fields("Created").Value) & "#;"
                     oCmd.Execute()
                     SyncStand += 1
                 End If
@@ -84,19 +84,19 @@ Partial Public Class MainIO
                     oCmd.CommandType = 1
                     oCmd.CommandText = "Update Stands set " & _
                     "Description = '" & QuoteSql(oDescRemote.Fields("Description").Value) & "'," & _
-                    " Acreage = " & oDescRemote.Fields("Acreage").Value & "," & _
+                    " Acreage = " & SqlNumber(oDescRemote.Fields("Acreage").Value) & "," & _
                     " ReadingDate = '" & oDescRemote.Fields("ReadingDate").Value & "'," & _
-                    " PrismFactor = " & oDescRemote.Fields("PrismFactor").Value & "," & _
-                    " Slope = " & oDescRemote.Fields("Slope").Value & "," & _
+                    " PrismFactor = " & SqlNumber(oDescRemote.Fields("PrismFactor").Value) & "," & _
+                    " Slope = " & SqlNumber(oDescRemote.Fields("Slope").Value) & "," & _
                     " GPS = '" & QuoteSql(oDescRemote.Fields("GPS").Value) & "'," & _
                     " Property = '" & QuoteSql(oDescRemote.Fields("Property").Value) & "'," & _
                     " LastUpdate = '" & oDescRemote.Fields("LastUpdate").Value & "'," & _
                     " StandingTree = " & oDescRemote.Fields("StandingTree").Value & "," & _
                     " Name = '" & QuoteSql(oDescRemote.Fields("Name").Value) & "'," & _
-                    " PracticeID = " & oDescRemote.Fields("PracticeID").Value & "," & _
+                    " PracticeID = " & SqlNumber(oDescRemote.Fields("PracticeID").Value) & "," & _
                     " PracticeYear = '" & QuoteSql(oDescRemote.Fields("PracticeYear").Value) & "'" & _
                     " where Created = #" & _
-                    oDescRemote.Fields("Created").Value & "#;"
+                    SqlDate(oDescRemote.Fields("Created").Value) & "#;"
                     oCmd.Execute()
                     SyncStand += 1
                 End If
@@ -118,7 +118,7 @@ Partial Public Class MainIO
             oDesc.CursorLocation = ADODB.CursorLocationEnum.adUseServer
             oDesc.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
             oDesc.LockType = ADODB.LockTypeEnum.adLockOptimistic
-            oDesc = oConn.Execute("select * from Stands where Created = #" & oDescRemote.Fields("Created").Value & "#;")
+            oDesc = oConn.Execute("select * from Stands where Created = #" & SqlDate(oDescRemote.Fields("Created").Value) & "#;")
 330:         If oDesc.EOF Then
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
@@ -126,11 +126,11 @@ Partial Public Class MainIO
                 oCmd.CommandType = 1
                 oCmd.CommandText = "insert into Stands " & _
                 "(Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property,StandingTree,Name,PracticeID,PracticeYear) values ('" & _
-                QuoteSql(oDescRemote.Fields("Description").Value) & "'," & oDescRemote.Fields("Acreage").Value & ",'" & _
-                oDescRemote.Fields("ReadingDate").Value & "'," & oDescRemote.Fields("PrismFactor").Value & "," & _
-                oDescRemote.Fields("Slope").Value & ",'" & QuoteSql(oDescRemote.Fields("GPS").Value) & "','" & oDescRemote.Fields("Created").Value & "','" & _
+                QuoteSql(oDescRemote.Fields("Description").Value) & "'," & SqlNumber(oDescRemote.Fields("Acreage").Value) & ",'" & _
+                oDescRemote.Fields("ReadingDate").Value & "'," & SqlNumber(oDescRemote.Fields("PrismFactor").Value) & "," & _
+                SqlNumber(oDescRemote.Fields("Slope").Value) & ",'" & QuoteSql(oDescRemote.Fields("GPS").Value) & "','" & oDescRemote.Fields("Created").Value & "','" & _
                 oDescRemote.Fields("LastUpdate").Value & "','" & QuoteSql(oDescRemote.Fields("Property").Value) & "'," & _
-                oDescRemote.Fields("StandingTree").Value & ",'" & QuoteSql(oDescRemote.Fields("Name").Value) & "'," & oDescRemote.Fields("PracticeID").Value & ",'" & QuoteSql(oDescRemote.Fields("PracticeYear").Value) & "');"
+                oDescRemote.Fields("StandingTree").Value & ",'" & QuoteSql(oDescRemote.Fields("Name").Value) & "'," & SqlNumber(oDescRemote.Fields("PracticeID").Value) & ",'" & QuoteSql(oDescRemote.Fields("PracticeYear").Value) & "');"
                 oCmd.Execute()
                 SyncStand += 1
             End If
@@ -153,6 +153,12 @@ vbErrorHandler:
     ''' Nothing or DBNull becomes an empty string, so a null text column is written as '' rather
     ''' than NULL.
     ''' </summary>
+    Private Function SqlNumber(ByVal value As Object) As String
+        ' A number is written with a period whatever the regional settings, and a missing one as Null.
+        If value Is Nothing OrElse IsDBNull(value) Then Return "Null"
+        Return Trim(Str(value))
+    End Function
+
     Private Function QuoteSql(ByVal value As Object) As String
         If value Is Nothing OrElse IsDBNull(value) Then Return ""
         Return Replace(CStr(value), "'", "''")

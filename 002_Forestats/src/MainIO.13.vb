@@ -40,7 +40,7 @@ Partial Public Class MainIO
             ' Created is the key that pairs a local plot with a remote one, and the # delimiters
             ' make it a date literal. A null LastUpdate on either side fails CDate and ends the
             ' run with -1.
-            rs1 = oRemoteConn.Execute("select * from Plots where Created = #" & rs0.Fields("Created").Value & "#;")
+            rs1 = oRemoteConn.Execute("select * from Plots where Created = #" & SqlDate(rs0.Fields("Created").Value) & "#;")
 230:        If rs1.EOF = True Then
                 'No soccess at the remote database for the current plot
                 oCmd = New ADODB.Command
@@ -111,7 +111,7 @@ Partial Public Class MainIO
             rs0.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             rs0.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
             rs0.LockType = ADODB.LockTypeEnum.adLockOptimistic
-            rs0 = oConn.Execute("select * from Plots where Created = #" & rs1.Fields("Created").Value & "#;")
+            rs0 = oConn.Execute("select * from Plots where Created = #" & SqlDate(rs1.Fields("Created").Value) & "#;")
 330:        If rs0.EOF = True Then
                 'No sucess at the local database for the current plot
                 oCmd = New ADODB.Command

@@ -33,7 +33,7 @@ Partial Public Class MainIO
 			rstR.CursorLocation = CursorLocationEnum.adUseServer
 			rstR.CursorType = CursorTypeEnum.adOpenDynamic
 			rstR.LockType = LockTypeEnum.adLockOptimistic
-			rstR = oRemoteConn.Execute("select * from Trees where Created = #" & rstL.Fields("Created").Value & _
+			rstR = oRemoteConn.Execute("select * from Trees where Created = #" & SqlDate(rstL.Fields("Created").Value) & _
 				"# and TreeID = " & rstL.Fields("TreeID").Value & ";")
 230:
 			' The row is missing remotely, so it is copied over with its own Created, LastUpdate
@@ -129,7 +129,7 @@ Partial Public Class MainIO
 			rstL.CursorLocation = CursorLocationEnum.adUseServer
 			rstL.CursorType = CursorTypeEnum.adOpenDynamic
 			rstL.LockType = LockTypeEnum.adLockOptimistic
-			rstL = oConn.Execute("select * from Trees where Created = #" & rstR.Fields("Created").Value & _
+			rstL = oConn.Execute("select * from Trees where Created = #" & SqlDate(rstR.Fields("Created").Value) & _
 				"# and TreeID = " & rstR.Fields("TreeID").Value & ";")
 330:
 			If rstL.EOF Then

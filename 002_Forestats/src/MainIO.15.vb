@@ -157,9 +157,14 @@ ErrorHandler:
 200:    If EstablishConnection() = False Then
             e = "Error during save: Connection could not be established"
         Else
+            ' The delete and the inserts run in one transaction, so a failed insert keeps the old rows.
+            oConn.BeginTrans()
 210:        e = UnitOfMeasureUserDefinedDelete()
             ' A delete error is returned as it is, and no rows are inserted over the old ones.
-            If Len(e) > 0 Then GoTo 999
+            If Len(e) > 0 Then
+                oConn.RollbackTrans()
+                GoTo 999
+            End If
 
 300:        oCmd = New ADODB.Command
             ' The inserts below put the values into the SQL unquoted. Each column must hold a
@@ -174,6 +179,7 @@ ErrorHandler:
 
 340:            oCmd.Execute()
             Next
+            oConn.CommitTrans()
 
         End If
 
@@ -182,6 +188,7 @@ ErrorHandler:
 ' Err.Erl gives the last numbered label reached. For example, 320 means the failure came while
 ' building or running an insert.
 ErrorHandler:
+        oConn.RollbackTrans()
         Return "Internal Error (" & Err.Erl & "): " & Err.Description
 
     End Function

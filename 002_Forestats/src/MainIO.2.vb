@@ -349,6 +349,8 @@ PROC_ERR:
         'measure record.
         alMeasures = UnitOfMeasureList()
         dtMeasureRead = UnitOfMeasureRead()
+        ' Without a connection the read gives Nothing, and the plain title is used.
+        If dtMeasureRead Is Nothing Then Return sMainTitle
         ' Row 0 exists whenever the read succeeds, because UnitOfMeasureRead adds a default row
         ' for an empty table; only the first row is used.
         drTemp = dtMeasureRead.Rows(0)
@@ -528,7 +530,7 @@ PROC_ERR:
             'Execute the statement
             oRS = oConn.Execute(sSQL)
 
-            oRS.MoveFirst()
+            If Not oRS.EOF Then oRS.MoveFirst()
             While Not oRS.EOF
                 sl_List.Add(oRS.Fields("ClassID").Value, oRS.Fields("ClassID").Value)
                 oRS.MoveNext()
@@ -556,7 +558,7 @@ PROC_ERR:
             'Execute the statement
             oRS = oConn.Execute(sSQL)
 
-            oRS.MoveFirst()
+            If Not oRS.EOF Then oRS.MoveFirst()
             While Not oRS.EOF
                 sl_List.Add(oRS.Fields("ClassID").Value, oRS.Fields("ClassID").Value)
                 oRS.MoveNext()
@@ -582,7 +584,7 @@ PROC_ERR:
             'Execute the statement
             oRS = oConn.Execute(sSQL)
 
-            oRS.MoveFirst()
+            If Not oRS.EOF Then oRS.MoveFirst()
             While Not oRS.EOF
                 sl_List.Add(oRS.Fields("ClassID").Value, oRS.Fields("ClassID").Value)
                 oRS.MoveNext()
@@ -700,6 +702,11 @@ PROC_ERR:
     Private Function SqlText(ByVal oValue As Object) As String
         'Doubles single quotes so the value stays inside its SQL string literal
         SqlText = Replace(oValue & "", "'", "''")
+    End Function
+
+    Private Function SqlDate(ByVal oValue As Object) As String
+        'The database reads a #...# date literal month first, whatever the machine's date format
+        SqlDate = CDate(oValue).ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
     End Function
 
 End Class

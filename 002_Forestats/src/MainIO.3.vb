@@ -96,7 +96,7 @@ ErrorHandler:
             strSQL = "select * from Prisms order by PrismFactor, PlotRadius"
             oRS = oConn.Execute(strSQL)
 
-            oRS.MoveFirst()
+            If Not oRS.EOF Then oRS.MoveFirst()
             Do While Not oRS.EOF
                 PrismsList.Add(oRS.Fields("PrismFactor").Value, oRS.Fields("PlotRadius").Value)
                 oRS.MoveNext()
@@ -121,7 +121,7 @@ ErrorHandler:
             strSQL = "select * from Slopes order by Slope, Factor;"
             oRS = oConn.Execute(strSQL)
 
-            oRS.MoveFirst()
+            If Not oRS.EOF Then oRS.MoveFirst()
             Do While Not oRS.EOF
                 SlopesList.Add(oRS.Fields("Slope").Value, oRS.Fields("Slope").Value)
                 oRS.MoveNext()
@@ -294,7 +294,7 @@ ErrorHandler:
             .ActiveConnection = oConn
             .CommandTimeout = iTrial
             .CommandType = ADODB.CommandTypeEnum.adCmdText
-220:        .CommandText = "delete from LandOwners where Created = #" & dtCreated.ToString & "#;"
+220:        .CommandText = "delete from LandOwners where Created = #" & SqlDate(dtCreated) & "#;"
 230:        .Execute()
         End With
 

@@ -33,7 +33,7 @@ Partial Public Class MainIO
 250:
                         If bResult Then
                             If Len(Trim(CType(drLandOwners.Item("PostalCode"), String))) = 5 Then
-                                If Not IsNumeric(Trim(CType(drLandOwners.Item("PostalCode"), String))) Then
+                                If Not Trim(CType(drLandOwners.Item("PostalCode"), String)) Like "#####" Then
                                     sResult = "Error during save: Please verify postal code is entered correctly"
                                     GoTo ErrorSuppress
                                 Else
@@ -100,6 +100,10 @@ NoError:
                                 End If
                             End If
 300:
+                            ' The quotes are doubled in a copy, so the caller's row keeps its text.
+                            Dim drCopy As DataRow = drLandOwners.Table.NewRow
+                            drCopy.ItemArray = drLandOwners.ItemArray
+                            drLandOwners = drCopy
                             drLandOwners.Item("Name") = Replace(CType(drLandOwners.Item("Name"), String), "'", "''")
                             drLandOwners.Item("AddressLine1") = Replace(CType(drLandOwners.Item("AddressLine1"), String), "'", "''")
                             drLandOwners.Item("AddressLine2") = Replace(CType(drLandOwners.Item("AddressLine2"), String), "'", "''")
@@ -153,7 +157,7 @@ ErrorSuppress:
                         "Phone = '" & drLandOwners.Item("Phone") & "', " & _
                         "EMailAddress = '" & drLandOwners.Item("EMailAddress") & "', " & _
                         "LastUpdate = '" & Now() & "' " & _
-                        " where Created = #" & drLandOwners.Item("Created") & "#;"
+                        " where Created = #" & SqlDate(drLandOwners.Item("Created")) & "#;"
                     sResult = CType(drLandOwners.Item("Created"), String)
                 End If
 
@@ -199,7 +203,7 @@ ErrorHandler:
         oRS.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
         oRS.LockType = ADODB.LockTypeEnum.adLockOptimistic
 
-        oRS = oConn.Execute("select * from Properties where LandOwner = #" & dtLandOwner.ToString & "# order by 1,2,3,4;")
+        oRS = oConn.Execute("select * from Properties where LandOwner = #" & SqlDate(dtLandOwner) & "# order by 1,2,3,4;")
 
         If Not oRS.EOF Then
 

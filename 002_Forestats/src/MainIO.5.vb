@@ -147,7 +147,7 @@ ErrorHandler:
             oCmd.CommandType = CommandTypeEnum.adCmdText
 
 220:
-            oCmd.CommandText = "delete from Properties where Created = #" & dtCreated.ToString & "#;"
+            oCmd.CommandText = "delete from Properties where Created = #" & SqlDate(dtCreated) & "#;"
 230:
             oCmd.Execute()
 300:
@@ -227,7 +227,7 @@ ErrorHandler:
             oRS.LockType = LockTypeEnum.adLockOptimistic
             ' "order by 3" sorts on the third column in the table's own column order, so
             ' reordering the table's columns changes the order of the rows returned.
-            oRS = oConn.Execute("select * from Stands where Property = #" & dtProperty.ToString & "# order by 3 desc;")
+            oRS = oConn.Execute("select * from Stands where Property = #" & SqlDate(dtProperty) & "# order by 3 desc;")
             If Not oRS.EOF Then
                 oRS.MoveFirst()
                 Do While Not oRS.EOF
@@ -372,7 +372,7 @@ ErrorHandler:
             oCmd.CommandType = CommandTypeEnum.adCmdText
 
 220:
-            oCmd.CommandText = "delete from Stands where Created = #" & dtCreated.ToString & "#;"
+            oCmd.CommandText = "delete from Stands where Created = #" & SqlDate(dtCreated) & "#;"
 230:
             oCmd.Execute()
 300:

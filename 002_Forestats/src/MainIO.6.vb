@@ -30,7 +30,7 @@ Partial Public Class MainIO
             oRS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             oRS.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
             oRS.LockType = ADODB.LockTypeEnum.adLockOptimistic
-            oRS = oConn.Execute("select * from Plots where Stand = #" & dtStand.ToString & "# order by 3;")
+            oRS = oConn.Execute("select * from Plots where Stand = #" & SqlDate(dtStand) & "# order by 3;")
 
             If oRS.EOF = False Then
 
@@ -102,7 +102,7 @@ Partial Public Class MainIO
                                        " Notes = '" & drPlots.Item("Notes") & "'," & _
                                        " LastUpdate = '" & Now & "'," & _
                                        " Stand = '" & drPlots.Item("Stand") & "'" & _
-                                       " where Created = #" & drPlots.Item("Created") & "#;"
+                                       " where Created = #" & SqlDate(drPlots.Item("Created")) & "#;"
 
                 End If
 
@@ -138,7 +138,7 @@ ErrorHandler:
             oCmd.CommandTimeout = iTrial
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
-220:        oCmd.CommandText = "delete from Plots where Created = #" & dtCreated.ToString & "#;"
+220:        oCmd.CommandText = "delete from Plots where Created = #" & SqlDate(dtCreated) & "#;"
 
 230:        oCmd.Execute()
 
@@ -181,7 +181,7 @@ ErrorHandler:
             oRS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             oRS.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
             oRS.LockType = ADODB.LockTypeEnum.adLockOptimistic
-            oRS = oConn.Execute("select * from Trees where Plot = #" & dtPlot.ToString & "# order by 10 desc;")
+            oRS = oConn.Execute("select * from Trees where Plot = #" & SqlDate(dtPlot) & "# order by 10 desc;")
 
             If oRS.EOF = False Then
 
@@ -242,6 +242,8 @@ ErrorHandler:
                 Return "Error during save: Connection could not be established"
             End If
 
+            ' The delete and the inserts run in one transaction, so a failed insert keeps the old trees.
+            oConn.BeginTrans()
 210:        TreesSave = TreesDelete(dtPlot)
             If Len(TreesSave) <= 0 Then
 
@@ -290,10 +292,12 @@ ErrorHandler:
                 Next
 
             End If
+            If Len(TreesSave) <= 0 Then oConn.CommitTrans() Else oConn.RollbackTrans()
 
 999:        Exit Function
 
 ErrorHandler:
+            oConn.RollbackTrans()
             Return "Internal Error (" & Err.Erl & "): " & Err.Description
 
     End Function
@@ -318,7 +322,7 @@ ErrorHandler:
             oCmd.CommandTimeout = iTrial
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
-220:        oCmd.CommandText = "delete from Trees where Plot = #" & dtPlot.ToString & "#;"
+220:        oCmd.CommandText = "delete from Trees where Plot = #" & SqlDate(dtPlot) & "#;"
 
 230:        oCmd.Execute()
 
@@ -427,7 +431,7 @@ ErrorHandler:
             oRs2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             oRs2.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
             oRs2.LockType = ADODB.LockTypeEnum.adLockOptimistic
-            oRs2 = oConn.Execute("select c.Created, c.TreeID, c.DBH, d.TreeCount from Stands a, Plots b, Trees c, TreesCalc d where a.Created = b.Stand and b.Created = c.Plot and c.Created = d.Created and c.TreeID = d.TreeID and a.Property = #" & oRs1.Fields("Property").Value & "# and Stand = #" & oRs1.Fields("Stand").Value & "# and SpeciesCode = '" & Replace(oRs1.Fields("SpeciesCode").Value & "", "'", "''") & "' order by a.Property, b.Stand, c.Created, c.TreeID;")
+            oRs2 = oConn.Execute("select c.Created, c.TreeID, c.DBH, d.TreeCount from Stands a, Plots b, Trees c, TreesCalc d where a.Created = b.Stand and b.Created = c.Plot and c.Created = d.Created and c.TreeID = d.TreeID and a.Property = #" & SqlDate(oRs1.Fields("Property").Value) & "# and Stand = #" & SqlDate(oRs1.Fields("Stand").Value) & "# and SpeciesCode = '" & Replace(oRs1.Fields("SpeciesCode").Value & "", "'", "''") & "' order by a.Property, b.Stand, c.Created, c.TreeID;")
 
             Do While Not oRs2.EOF
 
@@ -439,7 +443,7 @@ ErrorHandler:
                 oCmd.CommandTimeout = iTrial
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
-                oCmd.CommandText = "update TreesCalc set AveDiameterBySpecies = " & Trim(Str(dAveDiameterBySpecies)) & " where Created = #" & oRs2.Fields("Created").Value & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
+                oCmd.CommandText = "update TreesCalc set AveDiameterBySpecies = " & Trim(Str(dAveDiameterBySpecies)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
 
 
                 oCmd.Execute()

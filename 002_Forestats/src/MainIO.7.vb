@@ -44,7 +44,7 @@ Partial Public Class MainIO
             ' trees with a null class are not selected.
             oRs2 = oConn.Execute("select c.Plot, c.Created, c.TreeID, c.DBH, d.TreeCount from Stands a, Plots b, Trees c, TreesCalc d" & _
                     " where a.Created = b.Stand and b.Created = c.Plot and c.Created = d.Created and c.TreeID = d.TreeID" & _
-                    " and a.Property = #" & oRs1.Fields("Property").Value & "# and Stand = #" & oRs1.Fields("Stand").Value & "#" & _
+                    " and a.Property = #" & SqlDate(oRs1.Fields("Property").Value) & "# and Stand = #" & SqlDate(oRs1.Fields("Stand").Value) & "#" & _
                     " and ClassID = '" & Replace(oRs1.Fields("ClassID").Value & "", "'", "''") & "' order by a.Property, b.Stand, c.Created, c.TreeID;")
 
             Do While oRs2.EOF = False
@@ -61,7 +61,7 @@ Partial Public Class MainIO
                 ' Str always writes a period as the decimal separator, whatever the regional
                 ' settings. Trim drops the leading space Str puts before positive numbers, so the
                 ' value reads as a Jet numeric literal.
-                oCmd.CommandText = "update TreesCalc set AveDiameterByClass = " & Trim(Str(dAveDiameterByClass)) & " where Created = #" & oRs2.Fields("Created").Value & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
+                oCmd.CommandText = "update TreesCalc set AveDiameterByClass = " & Trim(Str(dAveDiameterByClass)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
                 oCmd.Execute()
                 oRs2.MoveNext()
             Loop
@@ -111,7 +111,7 @@ Partial Public Class MainIO
 
             oRs2 = oConn.Execute("select c.Created, c.TreeID, c.DBH, d.TreeCount from Stands a, Plots b, Trees c, TreesCalc d" & _
                     " where a.Created = b.Stand and b.Created = c.Plot and c.Created = d.Created and c.TreeID = d.TreeID" & _
-                    " and a.Property = #" & oRs1.Fields("Property").Value & "# and Stand = #" & oRs1.Fields("Stand").Value & "#" & _
+                    " and a.Property = #" & SqlDate(oRs1.Fields("Property").Value) & "# and Stand = #" & SqlDate(oRs1.Fields("Stand").Value) & "#" & _
                     " and ClassID = '" & Replace(oRs1.Fields("ClassID").Value & "", "'", "''") & "' and SpeciesCode = '" & Replace(oRs1.Fields("SpeciesCode").Value & "", "'", "''") & "' order by a.Property, b.Stand, c.Created, c.TreeID;")
 
             Do While oRs2.EOF = False
@@ -121,7 +121,7 @@ Partial Public Class MainIO
                 oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
                 oCmd.CommandTimeout = iTrial 'Specify a time of 60 seconds for the command to complete
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
-                oCmd.CommandText = "update TreesCalc set AveDiameterByClassSpecies = " & Trim(Str(dAveDiameterByClassSpecies)) & " where Created = #" & oRs2.Fields("Created").Value & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
+                oCmd.CommandText = "update TreesCalc set AveDiameterByClassSpecies = " & Trim(Str(dAveDiameterByClassSpecies)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
                 oCmd.Execute()
                 oRs2.MoveNext()
             Loop
@@ -169,7 +169,7 @@ Partial Public Class MainIO
 
             oRs2 = oConn.Execute("select c.Created, c.TreeID from Stands a, Plots b, Trees c, TreesCalc d" & _
                     " where a.Created = b.Stand and b.Created = c.Plot and c.Created = d.Created and c.TreeID = d.TreeID" & _
-                    " and a.Property = #" & oRs1.Fields("Property").Value & "# and Stand = #" & oRs1.Fields("Stand").Value & "#" & _
+                    " and a.Property = #" & SqlDate(oRs1.Fields("Property").Value) & "# and Stand = #" & SqlDate(oRs1.Fields("Stand").Value) & "#" & _
                     " order by a.Property, b.Stand, c.Created, c.TreeID;")
 
             Do While oRs2.EOF = False
@@ -178,7 +178,7 @@ Partial Public Class MainIO
                 oCmd.CommandTimeout = iTrial 'Specify a time of 60 seconds for the command to complete
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 ' Every tree in the stand gets the same stand total, written one row at a time.
-                oCmd.CommandText = "update TreesCalc set TotalNo = " & Trim(Str(oRs1.Fields(lEstimate).Value)) & " where Created = #" & oRs2.Fields("Created").Value & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
+                oCmd.CommandText = "update TreesCalc set TotalNo = " & Trim(Str(oRs1.Fields(lEstimate).Value)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
                 oCmd.Execute()
                 oRs2.MoveNext()
             Loop
@@ -225,7 +225,7 @@ Partial Public Class MainIO
             oRs2 = oConn.Execute("select c.Created, c.TreeID from Stands a, Plots b, Trees c, TreesCalc d" & _
                     " where a.Created = b.Stand and b.Created = c.Plot and c.ClassID = '" & Replace(oRs1.Fields("ClassID").Value & "", "'", "''") & "'" & _
                     " and c.Created = d.Created and c.TreeID = d.TreeID" & _
-                    " and a.Property = #" & oRs1.Fields("Property").Value & "# and Stand = #" & oRs1.Fields("Stand").Value & "#" & _
+                    " and a.Property = #" & SqlDate(oRs1.Fields("Property").Value) & "# and Stand = #" & SqlDate(oRs1.Fields("Stand").Value) & "#" & _
                     " order by a.Property, b.Stand, c.ClassID, c.Created, c.TreeID;")
 
             Do While oRs2.EOF = False
@@ -235,7 +235,7 @@ Partial Public Class MainIO
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 ' Every tree in the class gets the same class total; the class filter is in the
                 ' join above.
-                oCmd.CommandText = "update TreesCalc set TotalNoByClass = " & Trim(Str(oRs1.Fields(lEstimate).Value)) & " where Created = #" & oRs2.Fields("Created").Value & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
+                oCmd.CommandText = "update TreesCalc set TotalNoByClass = " & Trim(Str(oRs1.Fields(lEstimate).Value)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
                 oCmd.Execute()
                 oRs2.MoveNext()
             Loop
@@ -280,7 +280,7 @@ Partial Public Class MainIO
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
             ' Column 2 is the per-tree volume sum. It is written back to every TreesCalcTimber row
             ' of that tree.
-            oCmd.CommandText = "update TreesCalcTimber set TreeVolume = " & Trim(Str(oRs1.Fields(2).Value)) & " where Created = #" & oRs1.Fields("Created").Value & "# and TreeID = " & oRs1.Fields("TreeID").Value & ";"
+            oCmd.CommandText = "update TreesCalcTimber set TreeVolume = " & Trim(Str(oRs1.Fields(2).Value)) & " where Created = #" & SqlDate(oRs1.Fields("Created").Value) & "# and TreeID = " & oRs1.Fields("TreeID").Value & ";"
             oCmd.Execute()
             oRs1.MoveNext()
         Loop

@@ -212,7 +212,7 @@ Partial Public Class MainIO
 
 260: If bResult Then
       If Len(Trim(drSurveyor("PostalCode"))) = 5 Then
-        If Not (IsNumeric(Trim(drSurveyor("PostalCode")))) Then
+        If Not (Trim(drSurveyor("PostalCode")) Like "#####") Then
           SurveyorSave = sErrorStatement & "Please verify postal code is entered correctly"
           GoTo ExitRoutine
         End If

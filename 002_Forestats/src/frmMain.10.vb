@@ -393,7 +393,9 @@ Partial Public Class frmMain
             frmTreeClassSplit.BringToFront()
             Exit Sub
 ErrorHandler:
-            ' Errors from here on end the method without another attempt.
+            ' Errors from here on end the method without another attempt. GoTo -1 ends the handling
+            ' of the first error, so that ErrHandler catches a second one.
+            On Error GoTo -1
             On Error GoTo ErrHandler
             frmTreeClassSplit = New frmTreeClassSplit
 
@@ -507,6 +509,8 @@ ErrHandler:
 
         If iCol < 0 Then Exit Sub
 
+        ' As in TreesPopulate, no split dialog opens while classes are shifted down a row.
+        bTreePopulate = True
         'Old to New
         For i As Integer = iRow - 1 To iCol + 1 Step -1
             ' Walking from the bottom up copies each row before it is overwritten. With iRow = 5
@@ -554,6 +558,7 @@ ErrHandler:
             txtTenNew.Text = txtTenOld.Text
             txtSplitNew.Text = txtSplitOld.Text
         Next
+        bTreePopulate = False
 
 
         iPosOld = iCol * 9

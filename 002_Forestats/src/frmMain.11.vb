@@ -30,7 +30,8 @@ Partial Public Class frmMain
         ' Move all rows after selected up one row
         I = iRowSel + 1
         ' Shift each later row up by one, copying row J's text into row J - 1. iRowSel rises with
-        ' J, so K always points one row above X.
+        ' J, so K always points one row above X. As in TreesPopulate, no split dialog opens meanwhile.
+        bTreePopulate = True
         For J = I To iRow - 1
             K = iRowSel * 9
             cmbTags = pnlTrees.Controls(K + 1)
@@ -60,6 +61,7 @@ Partial Public Class frmMain
             txtSplit.Text = txtNextSplit.Text
             iRowSel += 1
         Next
+        bTreePopulate = False
         ' Remove last row of objects
         iRow -= 1
         K = iRow * 9
@@ -97,13 +99,13 @@ Partial Public Class frmMain
 
 
         ' Delete existing records as screen has to process all records to be sure they are
-        ' correctly identified as modified.
+        ' correctly identified as modified. A copy is kept to put back if validation fails.
+        dtTemp = dtTrees.Copy
         For I = dtTrees.Rows.Count - 1 To 0 Step -1
             dtTrees.Rows.RemoveAt(I)
         Next
         ' Process trees data area validating and adding to the table any records found modified
         bError = False
-        dtTemp = dtTrees
         For I = 0 To Me.iRow - 1
             iRow = I * 9
             cmbTags = pnlTrees.Controls(iRow + 1)
@@ -157,7 +159,8 @@ Partial Public Class frmMain
             End If
         Next
         If bError Then
-            dtTrees = dtTemp
+            dtTrees.Clear()
+            dtTrees.Merge(dtTemp)
             sMsg = "Please verify DBH, length, and quantity are numeric" & vbNewLine & _
                     "Please also verify valid class is selected including splits" & vbNewLine & _
                     "If ten year growth entered, please verify it is numeric"
@@ -312,16 +315,13 @@ Partial Public Class frmMain
             Exit Sub
         Else
             dtPlots = oIO.PlotsRead(dtStandSelect)
-            ' Moves to the earliest plot created after the current one. That is the new plot only
-            ' when no other plot lies between the two.
+            ' Moves to the latest plot created after the current one, which is the new plot.
             drFound = dtPlots.Select("Created > '" & dtPlotSelect.ToString & "'")
             If drFound.Length > 0 Then
-                ' Tricky part to locate the next dtPlotSelect from the following _
-                ' Check each row to see if created date is greater than dtPlotSelect _
-                ' and set smaller of this datetime or nextPlotfound
+                ' Check each row created after dtPlotSelect and keep the latest Created
                 Dim nextPlot As Date = drFound(0)("Created")
                 For X = 0 To drFound.Length - 1
-                    If nextPlot > drFound(X)("Created") Then
+                    If nextPlot < drFound(X)("Created") Then
                         nextPlot = drFound(X)("Created")
                     End If
                 Next

@@ -559,8 +559,10 @@ ErrorHandler:
         frmPractices.TopMost = True
     End Sub
 
-	Private Sub frmMain_Closed(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
+	Private Sub frmMain_Closing(ByVal eventSender As Object, ByVal eventArgs As FormClosingEventArgs) Handles Me.FormClosing
 		Call ExitRtn()
+		' ExitRtn returns only when the user cancels the exit, so the window stays open.
+		eventArgs.Cancel = True
 	End Sub
 	Private Sub CallSynchronizeForm()
 		On Error GoTo ErrorHandler

@@ -478,7 +478,7 @@ perror:
             grdLandOwners.UnSelect(iLoop)
 
             If IsDate(dtLOSelect) Then
-                For iLoop = 0 To grdLandOwners.VisibleRowCount - 1
+                For iLoop = 0 To dtLandOwners.Rows.Count - 1
                     If dtLOSelect = grdLandOwners.Item(iLoop, 8) Then
                         grdLandOwners.CurrentRowIndex = iLoop
                         grdLandOwners.Select(iLoop)
@@ -627,8 +627,8 @@ perror:
         btnLOProp.Visible = False
         btnLOSearch.Visible = True
 
-        Call PopulateStates()
         txtLOCreated.Text = ""
+        Call PopulateStates()
         txtLOName.Text = ""
         txtLOAddr1.Text = ""
         txtLOAddr2.Text = ""

@@ -48,7 +48,7 @@ Partial Public Class frmMain
          ' A US code is 5 digits or 5+4 digits with a dash, such as 12345 or 12345-6789.
          Select Case Len(txtLOPostalCode.Text)
             Case 5
-               If IsNumeric(txtLOPostalCode.Text) = False Then Return "Please verify postal code is entered correctly"
+               If Not txtLOPostalCode.Text Like "#####" Then Return "Please verify postal code is entered correctly"
             Case 10
                sZip = Mid(txtLOPostalCode.Text, 1, 5)
                sDash = Mid(txtLOPostalCode.Text, 6, 1)
@@ -372,7 +372,7 @@ ERROR_RTN:
          iRow = grdProperties.CurrentRowIndex
          grdProperties.UnSelect(iRow)
          If IsDate(dtPropSelect) Then
-            For iRow = 0 To grdProperties.VisibleRowCount - 1
+            For iRow = 0 To dtProperties.Rows.Count - 1
                ' Column 7 of the property grid holds Created. The matching row is selected and
                ' loaded into the fields.
                If dtPropSelect = grdProperties(iRow, 7) Then

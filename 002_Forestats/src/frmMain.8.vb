@@ -502,7 +502,7 @@ ErrHandler:
 
             'Try to reselect the current row
             If IsDate(Me.dtStandSelect) Then
-                For iRow = 0 To Me.grdStands.VisibleRowCount - 1
+                For iRow = 0 To Me.dtStands.Rows.Count - 1
                     ' Column 7 of the stand grid holds Created, the stand key kept in
                     ' dtStandSelect.
                     If CObj(Me.dtStandSelect) = Me.grdStands.Item(iRow, 7) Then

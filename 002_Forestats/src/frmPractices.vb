@@ -81,6 +81,9 @@ Public Class frmPractices
         ' With no rows showing there is nothing to select.
         If grdPractices.VisibleRowCount = 0 Then Exit Sub
 
+        ' The clicked row's ID is read before a save reloads the grid.
+        iRow = grdPractices.CurrentRowIndex
+        Dim oPracticeID As Object = grdPractices.Item(iRow, 0)
         If bChange = True Then
             Dim iAnswer As Integer
             Dim sMessage As String
@@ -98,9 +101,8 @@ Public Class frmPractices
             End If
         End If
 
-        iRow = grdPractices.CurrentRowIndex
         ' The ID is numeric, so the filter value is not quoted.
-        drArray = dtPractices.Select("PracticeID = " & grdPractices.Item(iRow, 0) & "")
+        drArray = dtPractices.Select("PracticeID = " & oPracticeID & "")
 
         If drArray.Length = 0 Then
             itmDelete.Visible = False
@@ -198,6 +200,11 @@ Public Class frmPractices
             iAnswer = CInt(MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification"))
 
             If iAnswer = DialogResult.No Then
+                Exit Sub
+            End If
+            Dim sMessage As String = PracticesSaveRtn()
+            If Len(Trim(sMessage)) > 0 Then
+                MsgBox(sMessage, MsgBoxStyle.Critical, "Change Notification")
                 Exit Sub
             End If
         End If

@@ -55,6 +55,7 @@ Public Class frmSpecies
 		Dim drFind() As DataRow
 		Dim bAdd As Boolean
 		Dim sRtn As String
+		Dim oOldValues() As Object = Nothing
 		' Writing these back raises TextChanged and sets bChange. A successful save clears it
 		' again through SpeciesReset.
 		txtCode.Text = UCase(Trim(txtCode.Text))
@@ -67,14 +68,14 @@ Public Class frmSpecies
 			' The text compare ignores case, so keeping the selected record's own code is not
 			' reported as a duplicate.
 			If StrComp(sCodeSelected, txtCode.Text, CompareMethod.Text) <> 0 Then
-				drFind = dtSpecies.Select("Code = '" & txtCode.Text & "'")
+				drFind = dtSpecies.Select("Code = '" & Replace(txtCode.Text, "'", "''") & "'")
 				If drFind.Length > 0 Then
 					sRtn = "Code already present"
 					GoTo EventExitSub
 				End If
 			End If
 			If Len(Trim(sCodeSelected)) = 0 Then
-				drFind = dtSpecies.Select("Code = '" & txtCode.Text & "'")
+				drFind = dtSpecies.Select("Code = '" & Replace(txtCode.Text, "'", "''") & "'")
 				If drFind.Length = 0 Then
 					bAdd = True
 				Else
@@ -83,7 +84,7 @@ Public Class frmSpecies
 			Else
 				' Looked up by the code as it was before editing, so a changed code updates the
 				' existing row.
-				drFind = dtSpecies.Select("Code = '" & sCodeSelected & "'")
+				drFind = dtSpecies.Select("Code = '" & Replace(sCodeSelected, "'", "''") & "'")
 				If drFind.Length = 0 Then
 					bAdd = True
 				Else
@@ -100,6 +101,7 @@ Public Class frmSpecies
 				dtSpecies.Rows.Add(drSpecies)
 			Else
 				drSpecies = drFind(0)
+				oOldValues = drSpecies.ItemArray
 				drSpecies.BeginEdit()
 				drSpecies("Code") = txtCode.Text
 				drSpecies("Description") = txtDescription.Text
@@ -111,6 +113,12 @@ Public Class frmSpecies
 			If Len(sRtn) = 0 Then
 				' On failure the entered values stay on screen for correction.
 				SpeciesReset()
+			ElseIf bAdd Then
+				' A failed save leaves the table as it was, so a retry is not taken for a duplicate.
+				dtSpecies.Rows.Remove(drSpecies)
+			Else
+				drSpecies.ItemArray = oOldValues
+				drSpecies.AcceptChanges()
 			End If
 		End If
 EventExitSub:
@@ -120,6 +128,9 @@ EventExitSub:
 		Dim drFind() As DataRow
 		Dim iPos As Integer
 		If grdSpecies.VisibleRowCount = 0 Then Exit Sub
+		' The clicked row's code is read before a save reloads the grid.
+		iPos = grdSpecies.CurrentRowIndex
+		Dim oCode As Object = grdSpecies.Item(iPos, 0)
 		If bChange Then
 			iPos = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
 			If iPos = MsgBoxResult.Yes Then
@@ -132,9 +143,8 @@ EventExitSub:
 				End If
 			End If
 		End If
-		iPos = grdSpecies.CurrentRowIndex
 		' Column 0 of the grid must hold the code, since its value is matched against Code.
-		drFind = dtSpecies.Select("Code = '" & grdSpecies.Item(iPos, 0) & "'")
+		drFind = dtSpecies.Select("Code = '" & Replace(oCode & "", "'", "''") & "'")
 		If drFind.Length = 0 Then
 			itmDelete.Visible = False
 			itmCancel.Visible = False

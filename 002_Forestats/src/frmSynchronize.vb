@@ -140,6 +140,8 @@ PROC_EXIT:
         End If
 
         sName = Me.txtLocation.Text & "\ForeSTats.mdb"
+        ' A location that already names the database file, as after an earlier check, is kept.
+        If StrComp(sPath, "ForeSTats.mdb", CompareMethod.Text) = 0 Then sName = Me.txtLocation.Text
         ' The length check keeps an empty location, such as after a cancelled dialog, from testing
         ' "\ForeSTats.mdb" at the drive root.
         If Len(Trim(Me.txtLocation.Text)) > 0 And _

@@ -130,7 +130,8 @@ Public Class frmTreeClassSplit
         Dim I, J, K As Integer
         'selects data string and enters in combos accordingly
 
-        If InStr(sPassedSplit, ";") = 0 Then
+        ' Every saved piece holds ":", also a split that gives 100% to one class.
+        If InStr(sPassedSplit, ":") = 0 Then
             SaveRtn()
             Exit Sub 'use default
         End If

@@ -66,6 +66,7 @@ Public Class frmTreeClasses
         Dim drWork() As DataRow
         Dim nPos As Integer
         Dim sMsg As String
+        Dim oOldValues() As Object = Nothing
 
         'Trim un-wanted blanks from the fields
         txtClassID.Text = Trim(UCase(txtClassID.Text))
@@ -104,7 +105,7 @@ Public Class frmTreeClasses
         ' The duplicate check runs only when the ID differs from the row loaded for editing, so
         ' saving a row under its own ID is not flagged as a clash.
         If StrComp(sClassSelected, txtClassID.Text, CompareMethod.Text) <> 0 Then
-            drWork = dtTreeClasses.Select("ClassID = '" & txtClassID.Text & "'")
+            drWork = dtTreeClasses.Select("ClassID = '" & Replace(txtClassID.Text, "'", "''") & "'")
             If drWork.Length > 0 Then
                 Return("Class already present")
             End If
@@ -119,7 +120,7 @@ Public Class frmTreeClasses
 
         'Set the new records values - Add.
         If Len(sClassSelected) = 0 Then
-            drWork = dtTreeClasses.Select("ClassID = '" & txtClassID.Text & "'")
+            drWork = dtTreeClasses.Select("ClassID = '" & Replace(txtClassID.Text, "'", "''") & "'")
             If drWork.Length = 0 Then
                 bAddMode = True
             Else
@@ -127,7 +128,7 @@ Public Class frmTreeClasses
             End If
 
         Else
-            drWork = dtTreeClasses.Select("ClassID = '" & sClassSelected & "'")
+            drWork = dtTreeClasses.Select("ClassID = '" & Replace(sClassSelected, "'", "''") & "'")
             If drWork.Length = 0 Then
                 bAddMode = True
             Else
@@ -149,6 +150,7 @@ Public Class frmTreeClasses
         Else
             'Set the updated record's values - Update.
             drTreeClasses = drWork(0)
+            oOldValues = drTreeClasses.ItemArray
 
             drTreeClasses.BeginEdit()
             drTreeClasses("ClassID") = txtClassID.Text
@@ -167,6 +169,12 @@ Public Class frmTreeClasses
 
         If Len(sMsg) = 0 Then
             Call TreeClassesReset()
+        ElseIf bAddMode Then
+            ' A failed save leaves the table as it was, so a retry is not taken for a duplicate.
+            dtTreeClasses.Rows.Remove(drTreeClasses)
+        Else
+            drTreeClasses.ItemArray = oOldValues
+            drTreeClasses.AcceptChanges()
         End If
 
         Return sMsg
@@ -182,6 +190,9 @@ Public Class frmTreeClasses
             Exit Sub
         End If
 
+        ' The clicked row's ID is read before a save reloads the grid.
+        nRow = grdTreeClasses.CurrentRowIndex
+        Dim oClassID As Object = grdTreeClasses.Item(nRow, 0)
         If bChange = True Then
             Response = MsgBox("Changes have been made.  Do you wish to save them before continuing?",  _
             MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1, "Change Notification")
@@ -197,9 +208,8 @@ Public Class frmTreeClasses
             End If
         End If
 
-        nRow = grdTreeClasses.CurrentRowIndex
         ' The grid's first column is taken as the ClassID of the current row.
-        Rows = dtTreeClasses.Select("ClassID = '" & grdTreeClasses.Item(nRow, 0) & "'")
+        Rows = dtTreeClasses.Select("ClassID = '" & Replace(oClassID & "", "'", "''") & "'")
         ' If the ID is not in the table, the form is cleared instead of loaded.
         If Rows.Length = 0 Then
             itmDelete.Visible = False

@@ -108,7 +108,9 @@ Public Class frmUnitOfMeasure
         If bChange Then
             iAnswer = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
             If iAnswer = MsgBoxResult.Yes Then
+                ' SaveRtn closes the form itself, and only when the save succeeds.
                 SaveRtn()
+                Exit Sub
             End If
         End If
 
@@ -135,9 +137,9 @@ L0:
 
 
     ''' <summary>
-    ''' Every activation rereads the stored setting and clears bChange.
+    ''' Every activation without unsaved changes rereads the stored setting and clears bChange.
     ''' </summary>
     Private Sub frmUnitOfMeasure_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        UnitOfMeasureReset()
+        If Not bChange Then UnitOfMeasureReset()
     End Sub
 End Class

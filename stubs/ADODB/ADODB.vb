@@ -1,6 +1,7 @@
 ' Stand-in for ADODB (ADO through the Microsoft Access ODBC driver), which can't be had here.
 ' It runs the program's SQL on an SQLite file through Mono.Data.Sqlite: Access date literals
-' (#...#) and quoted date strings in the current culture's format become stored dates, kept to whole
+' (#...#, read month first as Access does, and in the current culture's format only where that gives
+' no date) and quoted date strings in the current culture's format become stored dates, kept to whole
 ' seconds; names that begin with a digit are quoted; ? markers are filled in order. A Recordset
 ' holds all its rows, as a client cursor does. Only the members the program calls are here.
 Imports System.Globalization
@@ -52,6 +53,7 @@ Namespace ADODB
         Public CommandTimeout As Integer
         Public ConnectionTimeout As Integer
         Private oSqlite As SqliteConnection
+        Private oTransaction As SqliteTransaction
 
         Public ReadOnly Property State() As ObjectStateEnum
             Get
@@ -78,6 +80,20 @@ Namespace ADODB
             oSqlite = Nothing
         End Sub
 
+        Public Sub BeginTrans()
+            oTransaction = oSqlite.BeginTransaction()
+        End Sub
+
+        Public Sub CommitTrans()
+            oTransaction.Commit()
+            oTransaction = Nothing
+        End Sub
+
+        Public Sub RollbackTrans()
+            oTransaction.Rollback()
+            oTransaction = Nothing
+        End Sub
+
         Public Function Execute(ByVal CommandText As String, Optional ByRef RecordsAffected As Object = Nothing, Optional ByVal Options As Integer = -1) As Recordset
             Return Run(CommandText, New List(Of Object))
         End Function
@@ -86,6 +102,7 @@ Namespace ADODB
             If oSqlite Is Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
             Using oCmd As SqliteCommand = oSqlite.CreateCommand()
                 oCmd.CommandText = Translate(sSQL)
+                oCmd.Transaction = oTransaction
                 For Each oValue As Object In oValues
                     oCmd.Parameters.Add(New SqliteParameter With {.Value = StoredValue(oValue)})
                 Next
@@ -121,6 +138,7 @@ Namespace ADODB
 
         Private Shared Function DateLiteral(ByVal m As Match) As String
             Dim dtValue As Date
+            If DateTime.TryParse(m.Groups(1).Value, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, dtValue) Then Return "'" & StoredDate(dtValue) & "'"
             If Not TryCultureDate(m.Groups(1).Value, False, dtValue) Then Throw New FormatException("Syntax error in date in query expression '" & m.Value & "'.")
             Return "'" & StoredDate(dtValue) & "'"
         End Function
@@ -281,6 +299,7 @@ Namespace ADODB
         End Function
 
         Public Sub MoveFirst()
+            If oRows.Count = 0 Then Throw New InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted.")
             iRow = 0
         End Sub
 
