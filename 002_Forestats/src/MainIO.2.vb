@@ -390,6 +390,8 @@ PROC_ERR:
 
         dtTempTable = New DataTable
         dtTempTable = UnitOfMeasureUserDefinedDisplayRead()
+        ' Without a connection the read gives Nothing, and the default name is used.
+        If dtTempTable Is Nothing Then dtTempTable = New DataTable
         For Each drTempRow In dtTempTable.Rows
             ' Only the first row's DisplayName is used.
             sLastMeasure = drTempRow("DisplayName")

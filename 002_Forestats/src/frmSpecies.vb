@@ -64,6 +64,9 @@ Public Class frmSpecies
 			sRtn = "Description must be entered"
 		ElseIf Len(txtCode.Text) = 0 Then
 			sRtn = "Code must be entered"
+			' The taper factor box takes typing, and the table holds only whole numbers.
+		ElseIf Not IsNumeric(cmbTaperFactor.Text) Then
+			sRtn = "Taper factor must be entered"
 		Else
 			' The text compare ignores case, so keeping the selected record's own code is not
 			' reported as a duplicate.
