@@ -46,6 +46,15 @@ Public Class AdminTests
         Assert.Equal("WO", dtSpecies.Rows.Cast(Of DataRow).Single()("Code"))
         Assert.Equal("Eastern White Oak", dtSpecies.Rows(0)("Description"))
         Assert.Equal(70, New MainIO().SpeciesTaperFactor("WO"))
+        Using frm As New frmSpecies
+            frm.Show()
+            ' A typed taper factor must be a number; a code may hold a quote.
+            frm.txtCode.Text = "O'K" : frm.txtDescription.Text = "Quoted" : frm.cmbTaperFactor.Text = "x"
+            Assert.Equal("Taper factor must be entered", frm.SpeciesSaveRtn())
+            frm.cmbTaperFactor.Text = "78"
+            Assert.Equal("", frm.SpeciesSaveRtn())
+        End Using
+        Assert.Equal("Quoted", TestDatabase.Scalar("select Description from Species where Code = 'O''K'"))
     End Sub
 
     Private Shared Function AddSpecies(ByVal frm As frmSpecies, ByVal sCode As String, ByVal sDescription As String, ByVal sTaper As String) As String
@@ -92,6 +101,13 @@ Public Class AdminTests
         Assert.Equal(15D, drClass("DeductionPercentage"))
         Assert.True(drClass("Timber"))
         Assert.Equal("SAW", New MainIO().TreeClassesTimberList().GetKey(0))
+        Using frm As New frmTreeClasses
+            frm.Show()
+            ' A refused save leaves no row behind, so the corrected one goes through.
+            frm.txtClassID.Text = "PU" : frm.txtDescription.Text = "Pulp" : frm.cmbDeduction.Text = "150"
+            Assert.Equal("Error during save: Please verify deduction percentages are between 0 and 100", frm.TreeClassesSaveRtn())
+            Assert.Equal("", AddClass(frm, "PU", "Pulp", "15", True))
+        End Using
     End Sub
 
     Private Shared Function AddClass(ByVal frm As frmTreeClasses, ByVal sID As String, ByVal sDescription As String, ByVal sDeduction As String, ByVal bTimber As Boolean) As String
@@ -125,7 +141,11 @@ Public Class AdminTests
             SelectRow(frm.grdPractices, 0)
             Assert.Equal("Thinning", frm.txtPractice.Text)
             frm.txtPractice.Text = "Commercial thinning"
-            Assert.Equal("", frm.PracticesSaveRtn())
+            ' New asks before dropping the change, and Yes saves it.
+            Dialogs.Answer("Yes")
+            frm.itmCancel.PerformClick()
+            Assert.Equal("Changes have been made.  Do you wish to save them before continuing?", Dialogs.Messages.Single())
+            Assert.Equal("", frm.txtPractice.Text)
         End Using
         Dim dtPractices As DataTable = New MainIO().PracticesRead()
         Assert.Equal("Commercial thinning", dtPractices.Rows.Cast(Of DataRow).Single()("Practice"))
@@ -152,6 +172,10 @@ Public Class AdminTests
             frm.itmReset.PerformClick()
             Assert.Equal(10, CType(frm.grdSlopes.DataSource, DataTable).Rows.Count)
         End Using
+        ' The lists of empty tables are empty.
+        TestDatabase.Scalar("delete from Prisms; delete from Slopes; delete from TreeClasses;")
+        Dim oIO As New MainIO
+        Assert.Equal(New Integer() {0, 0, 0, 0, 0}, New Integer() {oIO.PrismsList().Count, oIO.SlopesList().Count, oIO.TreeClassesList().Count, oIO.TreeClassesTimberList().Count, oIO.TreeClassesNonTimberList().Count})
     End Sub
 
     <Fact>

@@ -135,6 +135,33 @@ Public Class ReportingTests
     End Sub
 
     <Fact>
+    Public Sub SynchronizeUnderADayFirstDateFormatFillsAnEmptySideOnceAndThenMatchesEveryRecord()
+        SurveyingTests.SetUp()
+        Dim sRemoteDb As String = Path.Combine(Directory.CreateDirectory("remote").FullName, "ForeSTats.mdb")
+        TestDatabase.Build(sRemoteDb)
+        Environment.CurrentDirectory = Path.GetDirectoryName(sRemoteDb)
+        SurveyingTests.BuildChain(New MainIO, "Remote", 2)
+        TestDatabase.Scalar("update Stands set Acreage = 2.5")
+        Environment.CurrentDirectory = Path.GetDirectoryName(Path.GetDirectoryName(sRemoteDb))
+        Dim oCulture As Globalization.CultureInfo = SurveyingTests.DayFirstKeys(sRemoteDb)
+        Try
+            Dialogs.Answer()
+            Dim slCounts As SortedList = New MainIO().Synchronize(sRemoteDb)
+            Assert.Equal(New Object() {1, 1, 1, 2, 4}, New Object() {slCounts("LandOwner"), slCounts("Property"), slCounts("Stand"), slCounts("Plot"), slCounts("Tree")})
+            slCounts = New MainIO().Synchronize(sRemoteDb)
+            Assert.Equal(New Object() {0, 0, 0, 0, 0}, New Object() {slCounts("LandOwner"), slCounts("Property"), slCounts("Stand"), slCounts("Plot"), slCounts("Tree")})
+            Assert.Empty(Dialogs.Messages)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+        For Each sTable As String In New String() {"LandOwners", "Properties", "Stands", "Plots", "Trees"}
+            Dim sSQL As String = "select count(*) || '/' || group_concat(Created) from " & sTable
+            Assert.Equal(TestDatabase.Scalar(sSQL, sRemoteDb), TestDatabase.Scalar(sSQL))
+        Next
+        Assert.Equal(2.5, TestDatabase.Scalar("select Acreage from Stands"))
+    End Sub
+
+    <Fact>
     Public Sub SynchronizeRefusesAFolderWithoutADatabaseAndADatabaseOfAnotherVersion()
         SurveyingTests.SetUp()
         Dim sRemote As String = Directory.CreateDirectory("remote").FullName
@@ -168,6 +195,11 @@ Public Class ReportingTests
             Assert.Equal("Changes have been made.  Would you like to cancel the exit?", Dialogs.Messages.Single())
             Assert.False(frm.IsDisposed)
             Assert.Equal("Smith Farm", frm.txtLOName.Text)
+            ' Closing the window asks the same, and Yes keeps it open.
+            Dialogs.Answer("Yes")
+            frm.Close()
+            Assert.Equal("Changes have been made.  Would you like to cancel the exit?", Dialogs.Messages.Single())
+            Assert.True(frm.Visible)
         End Using
     End Sub
 

@@ -148,12 +148,17 @@ Public Class SetupTests
             frm.Show()
             frm.lstFormula.SelectedIndex = 4
             frm.chkMetric.Checked = True
+            ' Coming back to the window, as after a message, keeps the unsaved choice.
+            TestDatabase.CallPrivate(frm, "frmUnitOfMeasure_Activated", frm, EventArgs.Empty)
             frm.itmSave.PerformClick()
         End Using
         Dim drUnit As DataRow = New MainIO().UnitOfMeasureRead().Rows(0)
         Assert.Equal(5, drUnit("FormulaCode"))
         Assert.True(drUnit("Metric"))
         Assert.Equal("ForeSTats - Scribner Sampling using Mesavage & Girard (12-ft Logs)", New MainIO().UnitOfMeasureTitle())
+        ' Without a database the plain title is used.
+        Environment.CurrentDirectory = IO.Directory.CreateDirectory("empty").FullName
+        Assert.Equal("ForeSTats", New MainIO().UnitOfMeasureTitle())
     End Sub
 
     <Fact>
@@ -172,6 +177,12 @@ Public Class SetupTests
             Assert.Equal("12", frm.Controls(56).Text)
             Assert.Equal("34", frm.Controls(57).Text)
         End Using
+        Assert.Equal(1050L, TestDatabase.Scalar("select count(*) from UnitOfMeasureUserDefined"))
+        ' A row the database refuses leaves the saved volumes as they were.
+        Dim oIO As New MainIO
+        Dim dtVolumes As DataTable = oIO.UnitOfMeasureUserDefinedRead()
+        dtVolumes.Rows(0)("Volume") = DBNull.Value
+        Assert.StartsWith("Internal Error (340)", oIO.UnitOfMeasureUserDefinedSave(dtVolumes))
         Assert.Equal(1050L, TestDatabase.Scalar("select count(*) from UnitOfMeasureUserDefined"))
     End Sub
 

@@ -166,6 +166,11 @@ Public Class SurveyingTests
             frm.itmReset.PerformClick()
             AdminTests.SelectRow(frm.grdProperties, 1)
             Assert.Equal("13", frm.txtPropSection.Text)
+            ' A property below the rows the grid shows is found and loaded again when the tab comes back.
+            frm.grdProperties.Height = 30
+            frm.tabMain.Tabs("Stand").Selected = True
+            frm.tabMain.Tabs("Property").Selected = True
+            Assert.Equal("13", frm.txtPropSection.Text)
             AdminTests.SelectRow(frm.grdProperties, 0)
             Assert.Equal("12", frm.txtPropSection.Text)
             Dialogs.Answer("Yes")
@@ -391,8 +396,12 @@ Public Class SurveyingTests
             Assert.Equal("No plot found before current plot", Dialogs.Messages.Single())
             frm.btnTreeNextPlot.PerformClick()
             Assert.Equal("Plot 2", frm.txtTreesPlot.Text)
+            ' New from an earlier plot moves to the new plot.
+            Thread.Sleep(1100)
+            frm.btnTreeNewPlot.PerformClick()
+            Assert.Equal("Plot 4", frm.txtTreesPlot.Text)
         End Using
-        Assert.Equal(3L, TestDatabase.Scalar("select count(*) from Plots"))
+        Assert.Equal(4L, TestDatabase.Scalar("select count(*) from Plots"))
     End Sub
 
     <Fact>
@@ -414,6 +423,23 @@ Public Class SurveyingTests
             frmSplit.Controls(3).Text = "40%"
             frmSplit.itmSave.PerformClick()
             Assert.Equal("PULP:60;SAW:40", frm.pnlTrees.Controls(8).Text)
+            ' A split that gives one class 100% is shown again as saved when the dialog reopens.
+            For Each sPercents As String() In New String()() {New String() {"60%", "100%", "0%", "PULP:100"}, New String() {"100%", "60%", "40%", "PULP:60;SAW:40"}}
+                Dim sSaved As String = frm.pnlTrees.Controls(8).Text
+                TestDatabase.CallPrivate(frm, "LoadTreeClassSplit", frm.pnlTrees.Controls(4))
+                frmSplit = TestDatabase.GetPrivate(frm, "frmTreeClassSplit")
+                Assert.Equal(sSaved, frm.pnlTrees.Controls(8).Text)
+                Assert.Equal(sPercents(0), frmSplit.Controls(1).Text)
+                sPercents = sPercents.Skip(1).ToArray()
+                frmSplit.Controls(1).Text = sPercents(0)
+                frmSplit.Controls(3).Text = sPercents(1)
+                frmSplit.itmSave.PerformClick()
+                Assert.Equal(sPercents(2), frm.pnlTrees.Controls(8).Text)
+            Next
+            ' Inserting a row above the split row opens no split dialog.
+            CType(frm.pnlTrees.Controls(0), Button).PerformClick()
+            Assert.False(CType(TestDatabase.GetPrivate(frm, "frmTreeClassSplit"), Form).Visible)
+            Assert.Equal("PULP:60;SAW:40", frm.pnlTrees.Controls(17).Text)
             Save(frm)
         End Using
         Assert.Equal("PULP:60;SAW:40", TestDatabase.Scalar("select ClassID from Trees"))
@@ -473,6 +499,47 @@ Public Class SurveyingTests
         Dim dtStand As Date = oIO.StandsRead(oIO.PropertiesRead(dtKeep).Rows(0)("Created")).Rows(0)("Created")
         Assert.Equal("", oIO.StandsDelete(dtStand))
         Assert.Equal(0L, TestDatabase.Scalar("select count(*) from Plots") + TestDatabase.Scalar("select count(*) from Trees"))
+    End Sub
+
+    ''' <summary>
+    ''' Moves every key of the surveying chain to 5 March 2026, keeping its time, and makes this
+    ''' thread write dates day first and decimals with a comma, as a German machine does.
+    ''' </summary>
+    Public Shared Function DayFirstKeys(Optional ByVal sFile As String = "ForeSTats.mdb") As Globalization.CultureInfo
+        For Each sColumns As String In New String() {"LandOwners Created", "Properties Created LandOwner", "Stands Created Property", "Plots Created Stand", "Trees Created Plot"}
+            Dim sNames As String() = sColumns.Split(" "c)
+            For i As Integer = 1 To sNames.Length - 1
+                TestDatabase.Scalar("update " & sNames(0) & " set " & sNames(i) & " = '2026-03-05 ' || substr(" & sNames(i) & ", 12)", sFile)
+            Next
+        Next
+        Dim oCulture As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Return oCulture
+    End Function
+
+    <Fact>
+    Public Sub UnderADayFirstDateFormatTheChainIsReadChangedComputedAndDeletedByItsKeys()
+        SetUp()
+        Dim oIO As New MainIO
+        BuildChain(oIO, "Keep", 1)
+        BuildChain(oIO, "Gone", 1)
+        Dim oCulture As Globalization.CultureInfo = DayFirstKeys()
+        Try
+            Dim drOwner As DataRow = oIO.LandOwnersRead().Select("Name = 'Keep'")(0)
+            drOwner("City") = "Boone"
+            oIO.LandOwnersSave(drOwner)
+            Assert.Equal("Boone", TestDatabase.Scalar("select City from LandOwners where Name = 'Keep'"))
+            Dim dtProperty As Date = oIO.PropertiesRead(drOwner("Created")).Rows(0)("Created")
+            Assert.Equal(1, oIO.StandsRead(dtProperty).Rows.Count)
+            Assert.True(oIO.ReportExtract())
+            Assert.Equal(0L, TestDatabase.Scalar("select count(*) from TreesCalc where AveDiameterByClass is null or TotalNo is null"))
+            Assert.Equal("", oIO.LandOwnersDelete(oIO.LandOwnersRead().Select("Name = 'Gone'")(0)("Created")))
+        Finally
+            Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+        Assert.Equal(New Object() {1L, 1L, 1L, 1L, 2L}, New Object() {TestDatabase.Scalar("select count(*) from LandOwners"), _
+            TestDatabase.Scalar("select count(*) from Properties"), TestDatabase.Scalar("select count(*) from Stands"), _
+            TestDatabase.Scalar("select count(*) from Plots"), TestDatabase.Scalar("select count(*) from Trees")})
     End Sub
 
     <Fact>
