@@ -526,9 +526,11 @@ Public Class SurveyingTests
         Dim oCulture As Globalization.CultureInfo = DayFirstKeys()
         Try
             Dim drOwner As DataRow = oIO.LandOwnersRead().Select("Name = 'Keep'")(0)
-            drOwner("City") = "Boone"
+            drOwner("City") = "O'Neill"
             oIO.LandOwnersSave(drOwner)
-            Assert.Equal("Boone", TestDatabase.Scalar("select City from LandOwners where Name = 'Keep'"))
+            ' The caller's row keeps its text; only the SQL doubles the quote.
+            Assert.Equal("O'Neill", drOwner("City"))
+            Assert.Equal("O'Neill", TestDatabase.Scalar("select City from LandOwners where Name = 'Keep'"))
             Dim dtProperty As Date = oIO.PropertiesRead(drOwner("Created")).Rows(0)("Created")
             Assert.Equal(1, oIO.StandsRead(dtProperty).Rows.Count)
             Assert.True(oIO.ReportExtract())
