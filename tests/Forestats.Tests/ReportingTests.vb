@@ -137,12 +137,14 @@ Public Class ReportingTests
     <Fact>
     Public Sub SynchronizeUnderADayFirstDateFormatFillsAnEmptySideOnceAndThenMatchesEveryRecord()
         SurveyingTests.SetUp()
-        Dim sRemoteDb As String = Path.Combine(Directory.CreateDirectory("remote").FullName, "ForeSTats.mdb")
+        Dim sLocal As String = Environment.CurrentDirectory
+        Dim sRemote As String = Directory.CreateDirectory("remote").FullName
+        Dim sRemoteDb As String = Path.Combine(sRemote, "ForeSTats.mdb")
         TestDatabase.Build(sRemoteDb)
-        Environment.CurrentDirectory = Path.GetDirectoryName(sRemoteDb)
+        Environment.CurrentDirectory = sRemote
         SurveyingTests.BuildChain(New MainIO, "Remote", 2)
         TestDatabase.Scalar("update Stands set Acreage = 2.5")
-        Environment.CurrentDirectory = Path.GetDirectoryName(Path.GetDirectoryName(sRemoteDb))
+        Environment.CurrentDirectory = sLocal
         Dim oCulture As Globalization.CultureInfo = SurveyingTests.DayFirstKeys(sRemoteDb)
         Try
             Dialogs.Answer()
