@@ -136,15 +136,15 @@ Partial Public Class frmMain
 
     End Sub
     Private Sub AddSpeciesColumn()
-        Dim oSP As SortedList
+        Dim slSpecies As SortedList
 
         cmbSpecies = New ComboBox
-        oSP = New SortedList
-        oSP = oIO.SpeciesList()
+        slSpecies = New SortedList
+        slSpecies = oIO.SpeciesList()
         ' GetByIndex walks the SortedList values in key order, so the items follow the keys, not
         ' the displayed text.
-        For i As Integer = 0 To oSP.Count - 1
-            cmbSpecies.Items.Add(oSP.GetByIndex(i))
+        For i As Integer = 0 To slSpecies.Count - 1
+            cmbSpecies.Items.Add(slSpecies.GetByIndex(i))
         Next
         ' iIndexSpecies must lie within the item count or setting SelectedIndex throws.
         cmbSpecies.SelectedIndex = iIndexSpecies
@@ -203,17 +203,17 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub AddClassColumn()
-        Dim oSP As SortedList
+        Dim slClasses As SortedList
 
         cmbClass = New ComboBox
-        oSP = New SortedList
+        slClasses = New SortedList
         If chkPropTimber.Checked Then
-            oSP = oIO.TreeClassesTimberList()
+            slClasses = oIO.TreeClassesTimberList()
         Else
-            oSP = oIO.TreeClassesNonTimberList()
+            slClasses = oIO.TreeClassesNonTimberList()
         End If
-        For i As Integer = 0 To oSP.Count - 1
-            cmbClass.Items.Add(CType(oSP.GetByIndex(i), String))
+        For i As Integer = 0 To slClasses.Count - 1
+            cmbClass.Items.Add(CType(slClasses.GetByIndex(i), String))
         Next
         ' Split is offered only for timber, and always as the last item.
         If chkPropTimber.Checked Then
@@ -344,7 +344,7 @@ Partial Public Class frmMain
 
     Private Sub LoadTreeClassSplit(ByVal sender As Object)
         Dim cmbClass As ComboBox
-        Dim iPr As Integer
+        Dim iPos As Integer
         Dim sCap As String
         Dim txtSplit As TextBox
         Dim sSplit As String
@@ -358,22 +358,22 @@ Partial Public Class frmMain
 110:    cmbClass = CType(sender, ComboBox)
 
 200:    If StrComp(cmbClass.Items(cmbClass.SelectedIndex), "Split", CompareMethod.Text) = 0 Then
-210:        iPr = Int(pnlTrees.Controls.IndexOf(cmbClass))
+210:        iPos = pnlTrees.Controls.IndexOf(cmbClass)
             ' The class box sits at offset 4 of its row, so -3 reaches the species box and the
             ' later +7 reaches the hidden split field at offset 8. Example: class at 13, species
             ' at 10, split at 17.
-            iPr = iPr - 3
+            iPos = iPos - 3
             sCap = "Tree Class Split"
-220:        If iPr >= 0 Then
+220:        If iPos >= 0 Then
                 Dim cmbSpecies As ComboBox
 
-                cmbSpecies = pnlTrees.Controls.Item(iPr)
+                cmbSpecies = pnlTrees.Controls.Item(iPos)
                 sCap = sCap & " for " & cmbSpecies.Text
             End If
-230:        iPr = iPr + 7
+230:        iPos = iPos + 7
 
 
-            txtSplit = pnlTrees.Controls.Item(iPr)
+            txtSplit = pnlTrees.Controls.Item(iPos)
             sSplit = Trim(txtSplit.Text)
 
 300:        On Error GoTo ErrorHandler
@@ -382,7 +382,7 @@ Partial Public Class frmMain
             Me.frmTreeClassSplit.Text = sCap
             ' The dialog gets the absolute panel index of the hidden split field and writes its
             ' result back through SetTreeClassSplit.
-            Me.frmTreeClassSplit.iSplitIndex = iPr
+            Me.frmTreeClassSplit.iSplitIndex = iPos
             Me.frmTreeClassSplit.sPassedSplit = sSplit
             Me.frmTreeClassSplit.frmParent = Me
             Me.frmTreeClassSplit.ShowInTaskbar = False
@@ -400,7 +400,7 @@ ErrorHandler:
             frmTreeClassSplit = New frmTreeClassSplit
 
             frmTreeClassSplit.Text = sCap
-            Me.frmTreeClassSplit.iSplitIndex = iPr
+            Me.frmTreeClassSplit.iSplitIndex = iPos
             Me.frmTreeClassSplit.sPassedSplit = sSplit
             Me.frmTreeClassSplit.frmParent = Me
             Me.frmTreeClassSplit.ShowInTaskbar = False

@@ -19,9 +19,9 @@ Partial Public Class frmMain
         Dim btn As Button = sender
         Dim iRowSel As Integer
         Dim I, J, K, X As Integer
-        Dim cmbTags, cmbSpecies, cmbClass, cmbNextSpecies As ComboBox
-        Dim dtTextBox1, dtTextBox2, txtDBH, txtLength, txtQuantity, txtGrowth, txtSplit As TextBox
-        Dim txtNextDBH, txtNextLength, txtNextSplit As TextBox
+        Dim cmbSpecies, cmbClass, cmbNextSpecies, cmbNextClass As ComboBox
+        Dim txtDBH, txtLength, txtQuantity, txtTenYear, txtNextDBH, txtNextLength, txtSplit As TextBox
+        Dim txtNextQuantity, txtNextTenYear, txtNextSplit As TextBox
         bChange = True
         ' Each tree row owns 9 consecutive panel controls, so index / 9 gives the row. IndexOf
         ' returns -1 for a control not in the panel, and Int(-1 / 9) floors to -1, which exits.
@@ -34,30 +34,29 @@ Partial Public Class frmMain
         bTreePopulate = True
         For J = I To iRow - 1
             K = iRowSel * 9
-            cmbTags = pnlTrees.Controls(K + 1)
-            dtTextBox1 = pnlTrees.Controls(K + 2)
-            dtTextBox2 = pnlTrees.Controls(K + 3)
-            cmbSpecies = pnlTrees.Controls(K + 4)
-            txtDBH = pnlTrees.Controls(K + 5)
-            txtLength = pnlTrees.Controls(K + 6)
+            cmbSpecies = pnlTrees.Controls(K + 1)
+            txtDBH = pnlTrees.Controls(K + 2)
+            txtLength = pnlTrees.Controls(K + 3)
+            cmbClass = pnlTrees.Controls(K + 4)
+            txtQuantity = pnlTrees.Controls(K + 5)
+            txtTenYear = pnlTrees.Controls(K + 6)
             txtSplit = pnlTrees.Controls(K + 8)
             ' Set indexes for the view to be moved up
             X = J * 9
-            ' These names do not match the slots. Slot 1 goes to slot 1, 2 to 2, 3 to 3, and so
-            ' on. Slots 0 and 7 are not copied, only slots 1-6 and 8.
-            cmbClass = pnlTrees.Controls(X + 1)
-            txtQuantity = pnlTrees.Controls(X + 2)
-            txtGrowth = pnlTrees.Controls(X + 3)
-            cmbNextSpecies = pnlTrees.Controls(X + 4)
-            txtNextDBH = pnlTrees.Controls(X + 5)
-            txtNextLength = pnlTrees.Controls(X + 6)
+            ' Slots 0 and 7, the buttons, are not copied.
+            cmbNextSpecies = pnlTrees.Controls(X + 1)
+            txtNextDBH = pnlTrees.Controls(X + 2)
+            txtNextLength = pnlTrees.Controls(X + 3)
+            cmbNextClass = pnlTrees.Controls(X + 4)
+            txtNextQuantity = pnlTrees.Controls(X + 5)
+            txtNextTenYear = pnlTrees.Controls(X + 6)
             txtNextSplit = pnlTrees.Controls(X + 8)
-            cmbTags.Text = cmbClass.Text
             cmbSpecies.Text = cmbNextSpecies.Text
-            dtTextBox1.Text = txtQuantity.Text
-            dtTextBox2.Text = txtGrowth.Text
+            cmbClass.Text = cmbNextClass.Text
             txtDBH.Text = txtNextDBH.Text
             txtLength.Text = txtNextLength.Text
+            txtQuantity.Text = txtNextQuantity.Text
+            txtTenYear.Text = txtNextTenYear.Text
             txtSplit.Text = txtNextSplit.Text
             iRowSel += 1
         Next
@@ -90,11 +89,9 @@ Partial Public Class frmMain
         Dim I As Integer
         Dim sMsg, sError As String
         Dim bSaved As Boolean = False
-        Dim cmbTags, cmbSpecies As ComboBox
-        ' This local shadows the field. Me.iRow is the row count, while this holds the first
-        ' control index of the row being read.
-        Dim iRow As Integer
-        Dim dtTextBox1, dtTextBox2, txtDBH, txtLength, txtSplit As TextBox
+        Dim cmbSpecies, cmbClass As ComboBox
+        Dim iPos As Integer
+        Dim txtDBH, txtLength, txtQuantity, txtTenYear, txtSplit As TextBox
         Dim dr As DataRow
 
 
@@ -106,52 +103,52 @@ Partial Public Class frmMain
         Next
         ' Process trees data area validating and adding to the table any records found modified
         bError = False
-        For I = 0 To Me.iRow - 1
-            iRow = I * 9
-            cmbTags = pnlTrees.Controls(iRow + 1)
-            dtTextBox1 = pnlTrees.Controls(iRow + 2)
-            dtTextBox2 = pnlTrees.Controls(iRow + 3)
-            cmbSpecies = pnlTrees.Controls(iRow + 4)
-            txtDBH = pnlTrees.Controls(iRow + 5)
-            txtLength = pnlTrees.Controls(iRow + 6)
-            txtSplit = pnlTrees.Controls(iRow + 8)
+        For I = 0 To iRow - 1
+            iPos = I * 9
+            cmbSpecies = pnlTrees.Controls(iPos + 1)
+            txtDBH = pnlTrees.Controls(iPos + 2)
+            txtLength = pnlTrees.Controls(iPos + 3)
+            cmbClass = pnlTrees.Controls(iPos + 4)
+            txtQuantity = pnlTrees.Controls(iPos + 5)
+            txtTenYear = pnlTrees.Controls(iPos + 6)
+            txtSplit = pnlTrees.Controls(iPos + 8)
             ' Any data in dbh or length translates to record that needs to be added to table
-            If Len(Trim(dtTextBox1.Text)) > 0 Or Len(Trim(dtTextBox2.Text)) > 0 Then
+            If Len(Trim(txtDBH.Text)) > 0 Or Len(Trim(txtLength.Text)) > 0 Then
                 ' Validate number data found in quantity, dbh, length or growth.
-                If Not IsNumeric(dtTextBox1.Text) Or Not IsNumeric(dtTextBox2.Text) Or Not IsNumeric(txtDBH.Text) Then
+                If Not IsNumeric(txtDBH.Text) Or Not IsNumeric(txtLength.Text) Or Not IsNumeric(txtQuantity.Text) Then
                     bError = True
                     Exit For
                 End If
-                If Len(Trim(txtLength.Text)) > 0 And Not IsNumeric(txtLength.Text) Then  ' OK If empty
+                If Len(Trim(txtTenYear.Text)) > 0 And Not IsNumeric(txtTenYear.Text) Then  ' OK If empty
                     bError = True
                     Exit For
                 End If
                 ' "Split" is matched case-insensitively. A split row needs its class typed in slot
                 ' 8.
-                If StrComp(cmbSpecies.Text, "Split", CompareMethod.Text) = 0 And Len(Trim(txtSplit.Text)) = 0 Then
+                If StrComp(cmbClass.Text, "Split", CompareMethod.Text) = 0 And Len(Trim(txtSplit.Text)) = 0 Then
                     bError = True
                     Exit For
                 End If
-                If StrComp(cmbSpecies.Text, "Split", CompareMethod.Text) <> 0 And Len(Trim(cmbSpecies.Text)) = 0 Then
+                If StrComp(cmbClass.Text, "Split", CompareMethod.Text) <> 0 And Len(Trim(cmbClass.Text)) = 0 Then
                     bError = True
                     Exit For
                 End If
                 dr = dtTrees.NewRow
-                dr("SpeciesCode") = cmbTags.Text
+                dr("SpeciesCode") = cmbSpecies.Text
                 ' IsNumeric accepts decimals, and CInt rounds them to even: "12.6" gives 13 and
                 ' "12.5" gives 12. A value beyond the Integer range passes IsNumeric but makes
                 ' CInt throw OverflowException.
-                dr("DBH") = CInt(dtTextBox1.Text)
-                dr("Length") = CInt(dtTextBox2.Text)
-                dr("Quantity") = CInt(txtDBH.Text)
-                If StrComp(cmbSpecies.Text, "Split", CompareMethod.Text) = 0 Then
+                dr("DBH") = CInt(txtDBH.Text)
+                dr("Length") = CInt(txtLength.Text)
+                dr("Quantity") = CInt(txtQuantity.Text)
+                If StrComp(cmbClass.Text, "Split", CompareMethod.Text) = 0 Then
                     dr("ClassID") = txtSplit.Text
                 Else
-                    dr("ClassID") = cmbSpecies.Text
+                    dr("ClassID") = cmbClass.Text
                 End If
                 ' Ten-year growth is optional and is the only value kept as Decimal.
-                If IsNumeric(txtLength.Text) Then
-                    dr("TenYear") = CDec(txtLength.Text)
+                If IsNumeric(txtTenYear.Text) Then
+                    dr("TenYear") = CDec(txtTenYear.Text)
                 Else
                     dr("TenYear") = ""
                 End If

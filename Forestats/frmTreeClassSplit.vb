@@ -30,32 +30,30 @@ Public Class frmTreeClassSplit
     End Sub
 
     Private Sub Initialize()
-        Dim slSpecies As New SortedList
+        Dim slTimberClasses As New SortedList
 
-        slSpecies = oIO.TreeClassesTimberList()
-        iClasses = slSpecies.Count
+        slTimberClasses = oIO.TreeClassesTimberList()
+        iClasses = slTimberClasses.Count
 
-        Dim rsRes1 As DataTable
-        rsRes1 = New DataTable
-        rsRes1 = oIO.TreeClassesRead()
+        Dim dtTreeClasses As DataTable = oIO.TreeClassesRead()
 
-        Dim res1 As DataRow
+        Dim drTreeClass As DataRow
 
         Dim ComboItem As String
 
-        Dim DefaultPercent4, DefaultPercent5 As Integer
+        Dim iDefaultPercent, iLastPercent As Integer
         Dim I, J As Integer
         'default combo as an equal share for each class column
-        DefaultPercent4 = CInt(100 / iClasses)
-        DefaultPercent5 = 100 - (DefaultPercent4 * (iClasses - 1))
+        iDefaultPercent = CInt(100 / iClasses)
+        iLastPercent = 100 - (iDefaultPercent * (iClasses - 1))
         I = 1
 
         ' Each timber row adds a label and then a combo, so row n's label is Controls(2n) and
         ' its combo is Controls(2n+1). The total labels come after all the pairs. Reset,
         ' CalcTotals and SaveRtn find the controls by these positions.
-        For Each res1 In rsRes1.Rows
+        For Each drTreeClass In dtTreeClasses.Rows
             'use for total in timber case. 0% for total in strip/other cases.
-            If CBool(res1("Timber")) Then
+            If CBool(drTreeClass("Timber")) Then
 
                 'add label 
 
@@ -63,7 +61,7 @@ Public Class frmTreeClassSplit
                 ' The class id is read back as the text before ":" with the first five
                 ' characters dropped, so "Class 12: Pine" gives "12". Reset and SaveRtn depend
                 ' on this prefix.
-                lblClass.Text = "Class " & res1("ClassID") & ": " & res1("Description")
+                lblClass.Text = "Class " & drTreeClass("ClassID") & ": " & drTreeClass("Description")
                 lblClass.Width = 336
                 lblClass.Height = 24
                 lblClass.Left = 24
@@ -86,8 +84,8 @@ Public Class frmTreeClassSplit
                     ComboItem = Trim(Str(J)) & "%"
 
                     cmbClass.Items.Add(ComboItem)
-                    If I = iClasses And J = DefaultPercent5 Then cmbClass.SelectedIndex = (J)
-                    If ((I <> iClasses) And (J = DefaultPercent4)) Then cmbClass.SelectedIndex = (J)
+                    If I = iClasses And J = iLastPercent Then cmbClass.SelectedIndex = (J)
+                    If ((I <> iClasses) And (J = iDefaultPercent)) Then cmbClass.SelectedIndex = (J)
                 Next J
                 AddHandler cmbClass.SelectedIndexChanged, AddressOf cmbClass_SelectedIndexChanged
                 AddHandler cmbClass.TextChanged, AddressOf cmbClass_TextChanged
@@ -146,34 +144,34 @@ Public Class frmTreeClassSplit
         Next
 
 
-        Dim sarr() As String
-        Dim sclass() As String
+        Dim sPieces() As String
+        Dim sClassParts() As String
         Dim sClassPercent As String
 
-        sarr = Split(sPassedSplit, ";")
+        sPieces = Split(sPassedSplit, ";")
 
         'split classPercent info from sPassedSplit 
-        'sarr(0) is first class info 
+        'sPieces(0) is first class info 
         'parse class to get % from class:#% format
-        For I = LBound(sarr) To UBound(sarr)
+        For I = LBound(sPieces) To UBound(sPieces)
             ' Pieces without ":" are skipped. Class ids match without regard to case. The
             ' percent plus "%" must match an item exactly, or the combo stays at 0%.
-            If InStr(sarr(I), ":") > 0 Then
-                sclass = Split(sarr(I), ":")
+            If InStr(sPieces(I), ":") > 0 Then
+                sClassParts = Split(sPieces(I), ":")
 
                 For J = 0 To iClasses - 1
                     lblClass = CType(Me.Controls.Item(J * 2), System.Windows.Forms.Label)
                     cmbClass = CType(Me.Controls.Item((J * 2) + 1), System.Windows.Forms.ComboBox)
 
-                    K = CInt(InStr(lblClass.Text, ":"))
+                    K = InStr(lblClass.Text, ":")
 
                     If K > 0 Then
                         sClassPercent = Mid(lblClass.Text, 1, K - 1)
                         sClassPercent = Trim(Mid(sClassPercent, 6))
                         If Len(sClassPercent) > 0 Then
-                            If (StrComp(sClassPercent, sclass(0), CompareMethod.Text) = 0) Then
+                            If (StrComp(sClassPercent, sClassParts(0), CompareMethod.Text) = 0) Then
 
-                                sClassPercent = (Trim((sclass(1))) & "%")
+                                sClassPercent = (Trim((sClassParts(1))) & "%")
                                 For K = 0 To (cmbClass.Items.Count - 1)
                                     If (StrComp(sClassPercent, CStr(cmbClass.Items.Item(K)), CompareMethod.Text) = 0) Then
                                         cmbClass.SelectedIndex = K
@@ -265,7 +263,7 @@ ErrHandler: 'not strictly an error --- lets user work with total
     End Sub
 
     Private Sub SaveRtn()
-        Dim sTmp As String
+        Dim sSplit As String
 100:
         On Error GoTo ErrHandler
 110:
@@ -289,7 +287,7 @@ ErrHandler: 'not strictly an error --- lets user work with total
                         sClassPercent = sClassPercent & ":"
                         iSelIndex = CInt(Mid(cmbClass.Text, 1, Len(cmbClass.Text) - 1))
                         If iSelIndex > 0 Then
-                            sTmp = sTmp & sClassPercent & Trim(Str(iSelIndex)) & ";" 'appends to previous and formats
+                            sSplit = sSplit & sClassPercent & Trim(Str(iSelIndex)) & ";" 'appends to previous and formats
                         End If
                     End If
                 End If
@@ -298,10 +296,10 @@ ErrHandler: 'not strictly an error --- lets user work with total
 
 210:
         ' Removes the trailing ";". If every class is 0%, nothing is sent to frmParent.
-        If Len(sTmp) > 0 Then
-            sTmp = Mid(sTmp, 1, Len(sTmp) - 1)
+        If Len(sSplit) > 0 Then
+            sSplit = Mid(sSplit, 1, Len(sSplit) - 1)
 220:
-            frmParent.SetTreeClassSplit(iSplitIndex, sTmp)
+            frmParent.SetTreeClassSplit(iSplitIndex, sSplit)
         End If
 
 ErrHandler:
