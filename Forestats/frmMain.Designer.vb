@@ -16,7 +16,7 @@ Partial Public Class frmMain
     Friend WithEvents btnTreePrevPlot As System.Windows.Forms.Button
     Friend WithEvents btnTreeNextPlot As System.Windows.Forms.Button
     Friend WithEvents btnTreeNewPlot As System.Windows.Forms.Button
-    Friend WithEvents ItmScrnPractices As System.Windows.Forms.MenuItem
+    Friend WithEvents itmScrnPractices As System.Windows.Forms.MenuItem
     Friend WithEvents lblStandPractice As System.Windows.Forms.Label
     Friend WithEvents lblStandYear As System.Windows.Forms.Label
     Friend WithEvents txtStandYear As System.Windows.Forms.TextBox

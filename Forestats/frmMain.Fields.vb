@@ -10,15 +10,14 @@ Partial Public Class frmMain
     Private oIO As New MainIO
 
     ' These member variables are used to track previous timestamps
-    Private dtLOSelectPrev As New DateTime(599266080000000000)
+    Private dtLOSelectPrev As Date = #1/1/1900#
     ''' <summary>
-    ''' Each value is a count of 100-nanosecond ticks. All five selection timestamps start from the
-    ''' same value, so change them together.
+    ''' All five selection timestamps start from the same date, so change them together.
     ''' </summary>
-    Private dtPropSelectPrev As New DateTime(599266080000000000)
-    Private dtStandSelectPrev As New DateTime(599266080000000000)
-    Private dtPlotSelectPrev As New DateTime(599266080000000000)
-    Private dtTreeSelectPrev As New DateTime(599266080000000000)
+    Private dtPropSelectPrev As Date = #1/1/1900#
+    Private dtStandSelectPrev As Date = #1/1/1900#
+    Private dtPlotSelectPrev As Date = #1/1/1900#
+    Private dtTreeSelectPrev As Date = #1/1/1900#
 
     ' These will be used to create the different forms (i.e. these are instantiating the 
     '   class members)

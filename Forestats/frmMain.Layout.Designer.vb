@@ -176,7 +176,7 @@ Partial Public Class frmMain
         Me.itmScrnTrees = New System.Windows.Forms.MenuItem()
         Me.itmScrnReports = New System.Windows.Forms.MenuItem()
         Me.MenuItem1 = New System.Windows.Forms.MenuItem()
-        Me.ItmScrnPractices = New System.Windows.Forms.MenuItem()
+        Me.itmScrnPractices = New System.Windows.Forms.MenuItem()
         Me.itmScrnPrisms = New System.Windows.Forms.MenuItem()
         Me.itmScrnSlopes = New System.Windows.Forms.MenuItem()
         Me.itmScrnSpecies = New System.Windows.Forms.MenuItem()
@@ -1677,7 +1677,7 @@ Partial Public Class frmMain
         'itmScreens
         '
         Me.itmScreens.Index = 0
-        Me.itmScreens.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.itmScrnSurveyor, Me.itmScrnLandOwners, Me.itmScrnProperties, Me.itmScrnTreeStands, Me.itmScrnTreePlots, Me.itmScrnTrees, Me.itmScrnReports, Me.MenuItem1, Me.ItmScrnPractices, Me.itmScrnPrisms, Me.itmScrnSlopes, Me.itmScrnSpecies, Me.itmScrnStates, Me.itmScrnTreeClasses, Me.MenuItem2, Me.itmScrnLicensing, Me.itmScrnUnitofMeasure, Me.itmScrnExportData, Me.itmScrnSynchronize})
+        Me.itmScreens.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.itmScrnSurveyor, Me.itmScrnLandOwners, Me.itmScrnProperties, Me.itmScrnTreeStands, Me.itmScrnTreePlots, Me.itmScrnTrees, Me.itmScrnReports, Me.MenuItem1, Me.itmScrnPractices, Me.itmScrnPrisms, Me.itmScrnSlopes, Me.itmScrnSpecies, Me.itmScrnStates, Me.itmScrnTreeClasses, Me.MenuItem2, Me.itmScrnLicensing, Me.itmScrnUnitofMeasure, Me.itmScrnExportData, Me.itmScrnSynchronize})
         Me.itmScreens.Text = "&Screens"
         '
         'itmScrnSurveyor
@@ -1720,10 +1720,10 @@ Partial Public Class frmMain
         Me.MenuItem1.Index = 7
         Me.MenuItem1.Text = "-"
         '
-        'ItmScrnPractices
+        'itmScrnPractices
         '
-        Me.ItmScrnPractices.Index = 8
-        Me.ItmScrnPractices.Text = "Practices"
+        Me.itmScrnPractices.Index = 8
+        Me.itmScrnPractices.Text = "Practices"
         '
         'itmScrnPrisms
         '

@@ -231,7 +231,7 @@ Partial Public Class frmMain
     End Sub
 #End Region
 
-#Region " Property resets "
+#Region " Forms "
     ''' <summary>
     ''' If Show fails, for example because the earlier instance was closed and disposed, the handler
     ''' creates a fresh instance and shows it. On Error GoTo 0 there means a second failure is
@@ -579,11 +579,7 @@ ErrorHandler:
 
 
     Private Sub frmMain_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Resize
-        Dim lWidth As Integer
-        Dim lHeight As Integer
-        lWidth = Me.Width
-        lHeight = Me.Height
-        Call MainSizing(lWidth, lHeight)
+        Call MainSizing(Me.Width, Me.Height)
     End Sub
 
     Private Sub MainSizing(ByVal iWidth As Integer, ByVal iHeight As Integer)

@@ -60,7 +60,7 @@ Partial Public Class frmMain
     Private Sub itmScrnSlopes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmScrnSlopes.Click
         Call CallSlopesForm()
     End Sub
-    Private Sub ItmScrnPractices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ItmScrnPractices.Click
+    Private Sub ItmScrnPractices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmScrnPractices.Click
         Call CallPracticesForm()
     End Sub
     Private Sub itmScrnPrisms_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmScrnPrisms.Click
@@ -395,7 +395,7 @@ perror:
             cmbLOStates.Visible = True
             cmbLOStates.Items.Clear()
             lstLOUSA.Items.Clear()
-            Dim iFirst As Integer = 0
+            Dim iSelected As Integer = 0
             For iCount = 0 To slStates.Count - 1
                 ' cmbLOStates and lstLOUSA are filled in step, so one index names the same state
                 ' in both. The SortedList orders the states by key.
@@ -404,12 +404,12 @@ perror:
                 ' The state match ignores case. If no key matches, index 0 is selected. If several
                 ' match, the last one wins.
                 If StrComp(CType(slStates.GetKey(iCount), String), txtLOState.Text, CompareMethod.Text) = 0 Then
-                    iFirst = iCount
+                    iSelected = iCount
                 End If
             Next
             ' Setting SelectedIndex can raise cmbLOStates_SelectedIndexChanged, which sets
             ' bChange. Callers clear bChange after this call, so that order must hold.
-            cmbLOStates.SelectedIndex = iFirst
+            cmbLOStates.SelectedIndex = iSelected
         End If
 
     End Sub
@@ -550,7 +550,7 @@ perror:
         grdLandOwners.TableStyles(0).GridColumnStyles(9).Width = 0
     End Sub
     Private Sub LandOwnerReset()
-        Dim drF() As DataRow
+        Dim drFound() As DataRow
 
         dtLandOwners = oIO.LandOwnersRead()
 
@@ -558,18 +558,18 @@ perror:
         If dtLandOwners.Rows.Count > 0 And IsDate(dtLOSelect) And dtLOSelect > #1/1/1900# Then
             ' The landowner is found by its Created value. Only the first matching row fills the
             ' fields.
-            drF = dtLandOwners.Select("Created = '" & dtLOSelect.ToString & "'")
-            If drF.Length > 0 Then ' Landowner must exist
-                txtLOName.Text = drF(0).Item("Name")
-                txtLOAddr1.Text = drF(0).Item("AddressLine1")
-                txtLOAddr2.Text = drF(0).Item("AddressLine2")
-                txtLOCity.Text = drF(0).Item("City")
-                txtLOState.Text = drF(0).Item("State")
-                txtLOPostalCode.Text = drF(0).Item("PostalCode")
-                txtLOPhone.Text = drF(0).Item("Phone")
-                txtLOEMail.Text = drF(0).Item("EmailAddress")
-                txtLOCreated.Text = drF(0).Item("Created")
-                txtLOLastUpdate.Text = drF(0).Item("LastUpdate")
+            drFound = dtLandOwners.Select("Created = '" & dtLOSelect.ToString & "'")
+            If drFound.Length > 0 Then ' Landowner must exist
+                txtLOName.Text = drFound(0).Item("Name")
+                txtLOAddr1.Text = drFound(0).Item("AddressLine1")
+                txtLOAddr2.Text = drFound(0).Item("AddressLine2")
+                txtLOCity.Text = drFound(0).Item("City")
+                txtLOState.Text = drFound(0).Item("State")
+                txtLOPostalCode.Text = drFound(0).Item("PostalCode")
+                txtLOPhone.Text = drFound(0).Item("Phone")
+                txtLOEMail.Text = drFound(0).Item("EmailAddress")
+                txtLOCreated.Text = drFound(0).Item("Created")
+                txtLOLastUpdate.Text = drFound(0).Item("LastUpdate")
 
                 txtLOCreated.Visible = True
                 lblLOCreated.Visible = True
