@@ -97,7 +97,7 @@ Partial Public Class frmMain
       End If
 
       Dim aryFoundRows() As DataRow
-      Dim drResults As DataRow
+      Dim drLandOwner As DataRow
 
       ' Mono's DataGrid locks for good when its bound table gets a first row; the reset binds it again.
       If dtLandOwners.Rows.Count = 0 Then grdLandOwners.DataSource = Nothing
@@ -106,46 +106,46 @@ Partial Public Class frmMain
       If IsDate(txtLOCreated.Text) Then
          aryFoundRows = dtLandOwners.Select("Created = '" & txtLOCreated.Text & "'")
          If aryFoundRows.Length > 0 Then
-            drResults = aryFoundRows(0)
-            drResults.BeginEdit()
+            drLandOwner = aryFoundRows(0)
+            drLandOwner.BeginEdit()
          Else
-            drResults = dtLandOwners.NewRow()
+            drLandOwner = dtLandOwners.NewRow()
             ' New rows get the #1/1/1900# marker for Created. Delete and the property screen treat
             ' a date at or before the marker as unsaved.
-            drResults("Created") = #1/1/1900#
+            drLandOwner("Created") = #1/1/1900#
          End If
-         drResults("Name") = txtLOName.Text
-         drResults("AddressLine1") = txtLOAddr1.Text
-         drResults("AddressLine2") = txtLOAddr2.Text
-         drResults("City") = txtLOCity.Text
-         drResults("State") = txtLOState.Text
-         drResults("PostalCode") = txtLOPostalCode.Text
-         drResults("Phone") = txtLOPhone.Text
-         drResults("EmailAddress") = txtLOEMail.Text
-         drResults("LastUpdate") = Now
+         drLandOwner("Name") = txtLOName.Text
+         drLandOwner("AddressLine1") = txtLOAddr1.Text
+         drLandOwner("AddressLine2") = txtLOAddr2.Text
+         drLandOwner("City") = txtLOCity.Text
+         drLandOwner("State") = txtLOState.Text
+         drLandOwner("PostalCode") = txtLOPostalCode.Text
+         drLandOwner("Phone") = txtLOPhone.Text
+         drLandOwner("EmailAddress") = txtLOEMail.Text
+         drLandOwner("LastUpdate") = Now
          If aryFoundRows.Length > 0 Then
             ' AcceptChanges ends the edit opened by BeginEdit above, and the row's state becomes
             ' Unchanged.
-            drResults.AcceptChanges()
+            drLandOwner.AcceptChanges()
          Else
-            dtLandOwners.Rows.Add(drResults)
+            dtLandOwners.Rows.Add(drLandOwner)
          End If
       Else
-         drResults = dtLandOwners.NewRow()
-         drResults("Name") = txtLOName.Text
-         drResults("AddressLine1") = txtLOAddr1.Text
-         drResults("AddressLine2") = txtLOAddr2.Text
-         drResults("City") = txtLOCity.Text
-         drResults("State") = txtLOState.Text
-         drResults("PostalCode") = txtLOPostalCode.Text
-         drResults("Phone") = txtLOPhone.Text
-         drResults("EmailAddress") = txtLOEMail.Text
-         drResults("Created") = #1/1/1900#
-         drResults("LastUpdate") = Now
-         dtLandOwners.Rows.Add(drResults)
+         drLandOwner = dtLandOwners.NewRow()
+         drLandOwner("Name") = txtLOName.Text
+         drLandOwner("AddressLine1") = txtLOAddr1.Text
+         drLandOwner("AddressLine2") = txtLOAddr2.Text
+         drLandOwner("City") = txtLOCity.Text
+         drLandOwner("State") = txtLOState.Text
+         drLandOwner("PostalCode") = txtLOPostalCode.Text
+         drLandOwner("Phone") = txtLOPhone.Text
+         drLandOwner("EmailAddress") = txtLOEMail.Text
+         drLandOwner("Created") = #1/1/1900#
+         drLandOwner("LastUpdate") = Now
+         dtLandOwners.Rows.Add(drLandOwner)
       End If
 
-      Return oIO.LandOwnersSave(drResults)
+      Return oIO.LandOwnersSave(drLandOwner)
 
 ERROR_RTN:
       Return Err.Description

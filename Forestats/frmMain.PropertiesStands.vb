@@ -31,7 +31,7 @@ Partial Public Class frmMain
 
         On Error GoTo ErrHandler
         Dim row As DataRow                              'working row
-        Dim rgDR() As DataRow
+        Dim drFound() As DataRow
         Dim sErrDescription As String                   'holds the err.Description of the last error
         ' Set only when a new row is added with Timber checked. Ticking Timber on an existing
         ' property creates no stand or plot.
@@ -69,15 +69,15 @@ Partial Public Class frmMain
             ' The filter compares the Created column with the text box contents, so a match
             ' depends on that text parsing to the stored date. When nothing matches, a new row is
             ' added even though the box held a date.
-            rgDR = dtProperties.Select("Created = '" & txtPropCreated.Text & "'")
-            If rgDR.Length > 0 Then
-                row = rgDR(0)
+            drFound = dtProperties.Select("Created = '" & txtPropCreated.Text & "'")
+            If drFound.Length > 0 Then
+                row = drFound(0)
                 row.BeginEdit()
             Else
                 row = dtProperties.NewRow
                 ' A new row gets the minimum date as Created. Elsewhere in this form, a Created at
                 ' or below that date means no saved record is selected.
-                row("Created") = New DateTime(1, 1, 1, 0, 0, 0, 0)
+                row("Created") = Date.MinValue
                 row("LandOwner") = dtLOSelect
             End If
             row("Description") = txtPropDescription.Text
@@ -88,7 +88,7 @@ Partial Public Class frmMain
             row("State") = txtPropState.Text
             row("LastUpdate") = Now
             row("Timber") = chkPropTimber.Checked
-            If rgDR.Length > 0 Then
+            If drFound.Length > 0 Then
                 ' AcceptChanges ends the edit begun above and marks the row Unchanged before it
                 ' reaches PropertiesSave. A new row goes there in the Added state instead.
                 row.AcceptChanges()
@@ -108,7 +108,7 @@ Partial Public Class frmMain
             row("State") = txtPropState.Text
             row("LandOwner") = dtLOSelect
             ' This is the same placeholder Created as in the new-row branch above.
-            row("Created") = New DateTime(1, 1, 1, 0, 0, 0, 0)
+            row("Created") = Date.MinValue
             row("LastUpdate") = Now
             row("Timber") = chkPropTimber.Checked
             dtProperties.Rows.Add(row)
@@ -167,7 +167,7 @@ ErrHandler:
         Else
             ' A Created at or below the minimum date belongs to an unsaved row, which has nothing
             ' to delete.
-            If CDate(txtPropCreated.Text) <= New DateTime(1, 1, 1, 0, 0, 0, 0) Then
+            If CDate(txtPropCreated.Text) <= Date.MinValue Then
                 MsgBox("Must select a row before it can be deleted", , "Delete Notification")
             Else
                 iAnswer = MsgBox("Do you wish delete all information related to this record?", MsgBoxStyle.YesNo, "Delete Notification")
@@ -181,7 +181,7 @@ ErrHandler:
                     If Len(strErrDescription) = 0 Then
                         ' Cleared to the minimum date, the form's "nothing selected" value, before
                         ' the property lists and controls are rebuilt.
-                        dtPropSelect = New DateTime(1, 1, 1, 0, 0, 0, 0)
+                        dtPropSelect = Date.MinValue
                         PropertiesReset()
                         PropertyInitial()
                     Else
@@ -264,7 +264,7 @@ ErrHandler:
 
         ' A reset runs when either key is the minimum date or the selection changed. Starting a
         ' new property therefore always clears the stand, plot and tree tabs.
-        If dtPropSelect = New DateTime(1, 1, 1, 0, 0, 0, 0) Or dtPropSelectPrev = New DateTime(1, 1, 1, 0, 0, 0, 0) Then
+        If dtPropSelect = Date.MinValue Or dtPropSelectPrev = Date.MinValue Then
             bReset = True
         End If
         If Not dtPropSelect = dtPropSelectPrev Then
@@ -369,7 +369,7 @@ ErrHandler:
 
     Private Sub PopulatePropStates()                    'populate the State range combo box
         Dim i, iState As Integer
-        Dim ipHard As New SortedList                    'temporary list to hold it
+        Dim slStates As New SortedList                    'temporary list to hold it
 
 
         ' A new property starts with the land owner's state.
@@ -379,10 +379,10 @@ ErrHandler:
         End If
 
         'get a list of states
-        ipHard = oIO.StatesList()
+        slStates = oIO.StatesList()
 
         ' With no state list, the free-text box is shown instead of the combo.
-        If ipHard.Count = 0 Then
+        If slStates.Count = 0 Then
             txtPropState.Visible = True
             cmbPropStates.Visible = False
         Else
@@ -391,13 +391,13 @@ ErrHandler:
 
             cmbPropStates.Items.Clear()
             iState = 0
-            For i = 0 To ipHard.Count - 1               'put the values into the combobox
+            For i = 0 To slStates.Count - 1               'put the values into the combobox
                 ' SortedList keeps keys in sorted order, so the combo is alphabetical. Each key's
                 ' value is its USA flag.
-                cmbPropStates.Items.Add(ipHard.GetKey(i))
-                lstPropUSA.Items.Add(ipHard(ipHard.GetKey(i)))
+                cmbPropStates.Items.Add(slStates.GetKey(i))
+                lstPropUSA.Items.Add(slStates(slStates.GetKey(i)))
                 ' Matching ignores case. With no match, the first entry is selected.
-                If StrComp(ipHard.GetKey(i), txtPropState.Text, CompareMethod.Text) = 0 Then
+                If StrComp(slStates.GetKey(i), txtPropState.Text, CompareMethod.Text) = 0 Then
                     iState = i
                 End If
             Next
@@ -411,21 +411,21 @@ ErrHandler:
 
     Private Sub PopulatePropCounty()                    'populate the in formation for the county range combo box
         Dim i As Integer
-        Dim ipHard As New SortedList                    'temporary list to hold it
+        Dim slCounties As New SortedList                    'temporary list to hold it
 
-        ipHard = oIO.PrincipalMeridianCountyList(txtPropState.Text) 'get the arraylist of counties
+        slCounties = oIO.PrincipalMeridianCountyList(txtPropState.Text) 'get the arraylist of counties
         cmbPropCounty.Items.Clear()
         ' The blank first item lets the user clear the county.
         cmbPropCounty.Items.Add("")
-        For i = 0 To ipHard.Count - 1               'put the values into the combobox
-            cmbPropCounty.Items.Add(ipHard.GetKey(i))
+        For i = 0 To slCounties.Count - 1               'put the values into the combobox
+            cmbPropCounty.Items.Add(slCounties.GetKey(i))
         Next
 
     End Sub
 
     Private Sub PopulatePropTownship()                  'populate the information for the township combo box
         Dim i As Integer
-        Dim ipHard As New SortedList                    'temporary list to hold it
+        Dim slTownships As New SortedList                    'temporary list to hold it
 
         cmbPropTownship.Items.Clear()                   'clear the township
         cmbPropTownship.Items.Add("")
@@ -433,16 +433,16 @@ ErrHandler:
         If Len(Trim(cmbPropCounty.Text)) = 0 Then       'if no county return to the calling sub
             Exit Sub
         End If
-        ipHard = oIO.PrincipalMeridianTownshipList(txtPropState.Text, cmbPropCounty.Text)  'get the arraylist of Townships
-        For i = 0 To ipHard.Count - 1               'put the values into the combobox
-            cmbPropTownship.Items.Add(ipHard.GetKey(i))
+        slTownships = oIO.PrincipalMeridianTownshipList(txtPropState.Text, cmbPropCounty.Text)  'get the arraylist of Townships
+        For i = 0 To slTownships.Count - 1               'put the values into the combobox
+            cmbPropTownship.Items.Add(slTownships.GetKey(i))
         Next
 
     End Sub
 
     Private Sub PopulatePropRange()                     'populate the information for the range combo box
         Dim i As Integer
-        Dim ipHard As New SortedList                    'temporary list to hold it
+        Dim slRanges As New SortedList                    'temporary list to hold it
 
         cmbPropRange.Items.Clear()                      'clear the range
         cmbPropRange.Items.Add("")                      'add a blank so that a user can deselect
@@ -452,9 +452,9 @@ ErrHandler:
         End If
 
 
-        ipHard = oIO.PrincipalMeridianRangeList(txtPropState.Text, cmbPropCounty.Text, cmbPropTownship.Text)
-        For i = 0 To ipHard.Count - 1               'put the values into the combobox
-            cmbPropRange.Items.Add(ipHard.GetKey(i))
+        slRanges = oIO.PrincipalMeridianRangeList(txtPropState.Text, cmbPropCounty.Text, cmbPropTownship.Text)
+        For i = 0 To slRanges.Count - 1               'put the values into the combobox
+            cmbPropRange.Items.Add(slRanges.GetKey(i))
         Next
 
     End Sub
@@ -505,7 +505,7 @@ ErrHandler:
                 For iRow = 0 To Me.dtStands.Rows.Count - 1
                     ' Column 7 of the stand grid holds Created, the stand key kept in
                     ' dtStandSelect.
-                    If CObj(Me.dtStandSelect) = Me.grdStands.Item(iRow, 7) Then
+                    If Me.dtStandSelect = Me.grdStands.Item(iRow, 7) Then
                         Me.grdStands.CurrentRowIndex = iRow
                         Me.grdStands.Select(iRow)
                         StandReset()
@@ -586,7 +586,7 @@ ErrHandler:
         Dim row As DataRow()
 
         Me.dtStands = oIO.StandsRead(dtPropSelect)
-        If Me.dtStands.Rows.Count > 0 And IsDate(Me.dtStandSelect) And Me.dtStandSelect > New DateTime(1, 1, 1, 0, 0, 0, 0) Then
+        If Me.dtStands.Rows.Count > 0 And IsDate(Me.dtStandSelect) And Me.dtStandSelect > Date.MinValue Then
             ' The filter uses the date's ToString text, so a match depends on that text parsing
             ' back to the stored Created value under the current culture.
             row = Me.dtStands.Select("Created = '" & Me.dtStandSelect.ToString() & "'")
@@ -675,7 +675,7 @@ ErrHandler:
         If IsDate(Me.txtStandCreated.Text) Then
             ' Delete and cancel are offered only for a saved stand, whose Created is after the
             ' minimum date.
-            If CDate(Me.txtStandCreated.Text) > New DateTime(1, 1, 1, 0, 0, 0, 0) Then
+            If CDate(Me.txtStandCreated.Text) > Date.MinValue Then
                 Me.itmDelete.Visible = True
                 Me.itmCancel.Visible = True
             Else
@@ -692,7 +692,7 @@ ErrHandler:
     Public Sub StandInitial()           'initialize the screen
         ' Plot and tree stay enabled while a stand is still selected. Only the minimum date
         ' disables them.
-        If Me.dtStandSelect = New DateTime(1, 1, 1, 0, 0, 0, 0) Then
+        If Me.dtStandSelect = Date.MinValue Then
             Me.tabMain.Tabs("Plot").Enabled = False
             Me.tabMain.Tabs("Tree").Enabled = False
         End If

@@ -13,9 +13,9 @@ Partial Public Class frmMain
 	''' </summary>
 	Private Function StandSaveRtn() As String
 
-		On Error GoTo Err_Renamed
+		On Error GoTo ErrHandler
 
-		Dim iPractices_ID As Integer
+		Dim iPracticeID As Integer
 		Dim Row As DataRow
 		Dim Rows() As DataRow
 
@@ -53,7 +53,7 @@ Partial Public Class frmMain
 			End If
 		End If
 
-		iPractices_ID = 0
+		iPracticeID = 0
 
 		' Mono's DataGrid locks for good when its bound table gets a first row; the reset binds it again.
 		If dtStands.Rows.Count = 0 Then grdStands.DataSource = Nothing
@@ -80,7 +80,7 @@ Partial Public Class frmMain
 			' The round trip through ToShortDateString drops the time of day, so the reading date
 			' is stored at midnight.
 			Row("ReadingDate") = CDate(calStandReadingDate.Value.ToShortDateString)
-			' CInt raises an error on text that is not numeric, and the handler at Err_Renamed
+			' CInt raises an error on text that is not numeric, and the handler at ErrHandler
 			' returns that error's message. Prism factor and slope are saved even for logs, when
 			' these combos are hidden.
 			Row("PrismFactor") = CInt(cmbPrismFactor.Text)
@@ -97,8 +97,8 @@ Partial Public Class frmMain
 
 			' The blank first entry trims to nothing, so PracticeID stays 0 when no practice is
 			' chosen.
-			If Len(Trim(cmbPractice.Text)) > 0 Then iPractices_ID = oIO.PracticesReadByPractice(cmbPractice.Text)
-			Row("PracticeID") = iPractices_ID
+			If Len(Trim(cmbPractice.Text)) > 0 Then iPracticeID = oIO.PracticesReadByPractice(cmbPractice.Text)
+			Row("PracticeID") = iPracticeID
 			Row("PracticeYear") = txtStandYear.Text
 
 			If Rows.Length > 0 Then
@@ -131,8 +131,8 @@ Partial Public Class frmMain
 				Row("StandingTree") = False
 			End If
 
-			If Len(Trim(cmbPractice.Text)) > 0 Then iPractices_ID = oIO.PracticesReadByPractice(cmbPractice.Text)
-			Row("PracticeID") = iPractices_ID
+			If Len(Trim(cmbPractice.Text)) > 0 Then iPracticeID = oIO.PracticesReadByPractice(cmbPractice.Text)
+			Row("PracticeID") = iPracticeID
 			Row("PracticeYear") = txtStandYear.Text
 
 			dtStands.Rows.Add(Row)
@@ -143,7 +143,7 @@ Partial Public Class frmMain
 
 		Exit Function
 
-Err_Renamed:
+ErrHandler:
 		StandSaveRtn = Err.Description
 
 	End Function
@@ -265,7 +265,7 @@ Err_Renamed:
 		cmbPrismFactor.Items.Clear()
 
 		For i = 0 To slLookup.Count - 1
-			cmbPrismFactor.Items.Add(CObj(slLookup.GetKey(i)))
+			cmbPrismFactor.Items.Add(slLookup.GetKey(i))
 		Next i
 
 		' Setting SelectedIndex to 0 raises an error if the lookup list is empty.
@@ -282,7 +282,7 @@ Err_Renamed:
 		cmbSlope.Items.Clear()
 
 		For i = 0 To slLookup.Count - 1
-			cmbSlope.Items.Add(CObj(slLookup.GetKey(i)))
+			cmbSlope.Items.Add(slLookup.GetKey(i))
 		Next i
 
 		cmbSlope.SelectedIndex = 0
@@ -298,9 +298,9 @@ Err_Renamed:
 
 		cmbPractice.Items.Clear()
 		' The blank entry keeps index 0 meaning "no practice", which StandSaveRtn relies on.
-		cmbPractice.Items.Add(CObj(" "))
+		cmbPractice.Items.Add(" ")
 		For Each dr In dt.Rows
-			cmbPractice.Items.Add(CObj(dr("Practice")))
+			cmbPractice.Items.Add(dr("Practice"))
 		Next
 
 		cmbPractice.SelectedIndex = 0
@@ -312,8 +312,8 @@ Err_Renamed:
 		cmbStandingTree.Items.Clear()
 		' The order matters: index 0 is tested as Standing Tree in StandSaveRtn and in
 		' cmbStandingTree_SelectedIndexChanged.
-		cmbStandingTree.Items.Add(CObj("Standing Tree"))
-		cmbStandingTree.Items.Add(CObj("Log"))
+		cmbStandingTree.Items.Add("Standing Tree")
+		cmbStandingTree.Items.Add("Log")
 
 		cmbStandingTree.SelectedIndex = 0
 
@@ -387,7 +387,7 @@ Err_Renamed:
 
 	Private Sub PlotsReset()
 
-		On Error GoTo Err_Renamed
+		On Error GoTo ErrHandler
 
 		' 8/14/04 - Added code to make all menu screens invisible, as children screens opened from other parts of program
 		'           can allow another screen type (stand, plot, tree) to be invisible for given program part
@@ -455,7 +455,7 @@ Err_Renamed:
 
 		Exit Sub
 
-Err_Renamed:
+ErrHandler:
 		MsgBox("Error: " & Err.Description)
 
 	End Sub
@@ -537,10 +537,9 @@ Err_Renamed:
 				itmCancel.Visible = False
 			End If
 		Else
-			Dim dDate As Date
-			' An unassigned Date is 1/1/0001, not the 1/1/1900 marker, so this reads trees for a
+			' Date.MinValue is 1/1/0001, not the 1/1/1900 marker, so this reads trees for a
 			' plot date that no saved plot carries.
-			dtTrees = oIO.TreesRead(dDate)
+			dtTrees = oIO.TreesRead(Date.MinValue)
 			itmDelete.Visible = False
 			itmCancel.Visible = False
 		End If
@@ -577,7 +576,7 @@ Err_Renamed:
 	Private Function PlotSaveRtn() As String
 
 
-		On Error GoTo Err_Renamed
+		On Error GoTo ErrHandler
 
 		Dim Row As DataRow
 		Dim Rows() As DataRow
@@ -632,7 +631,7 @@ Err_Renamed:
 
 		Exit Function
 
-Err_Renamed:
+ErrHandler:
 		PlotSaveRtn = Err.Description
 
 	End Function
