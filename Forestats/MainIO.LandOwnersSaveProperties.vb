@@ -126,7 +126,7 @@ ErrorSuppress:
 410:
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = CommandTypeEnum.adCmdText
 
 420:

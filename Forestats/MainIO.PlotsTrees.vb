@@ -88,7 +88,7 @@ Partial Public Class MainIO
 
 410:            oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 420:            If DateDiff(DateInterval.Second, CDate("7/12/1900"), drPlots.Item("Created")) < 1 Then
@@ -135,7 +135,7 @@ ErrorHandler:
 
 210:        oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 220:        oCmd.CommandText = "delete from Plots where Created = #" & SqlDate(dtCreated) & "#;"
@@ -267,7 +267,7 @@ ErrorHandler:
 
 330:                oCmd = New ADODB.Command
                     oCmd.ActiveConnection = oConn
-                    oCmd.CommandTimeout = iTrial
+                    oCmd.CommandTimeout = iTimeout
                     oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
                     oCmd.CommandText = "insert into Trees (SpeciesCode,ClassID,DBH,Length,TenYear,Quantity,TaperFactor,Plot,Created,LastUpdate,TreeID)" & _
@@ -319,7 +319,7 @@ ErrorHandler:
 
 210:        oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 220:        oCmd.CommandText = "delete from Trees where Plot = #" & SqlDate(dtPlot) & "#;"
@@ -355,7 +355,7 @@ ErrorHandler:
 
 200:        oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 210:        oCmd.CommandText = "insert into TreesCalc (Created,TreeID,TreeCount,BasalArea,Volume,NumberOfPlots,2InchDiameter,AveDiameterBySpecies,AveDiameterByClass,AveDiameterByClassSpecies,Weighted,TotalNo,TotalNoByClass)" & _
@@ -392,7 +392,7 @@ ErrorHandler:
 
 200:        oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 210:        oCmd.CommandText = "insert into TreesCalcTimber (Created,TreeID,ClassID,Split,Volume,TreeVolume)" & _
@@ -440,7 +440,7 @@ ErrorHandler:
 
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
                 oCmd.CommandText = "update TreesCalc set AveDiameterBySpecies = " & Trim(Str(dAveDiameterBySpecies)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"

@@ -34,7 +34,7 @@ Partial Public Class MainIO
 210:    oCmd = New ADODB.Command
         With oCmd
             .ActiveConnection = oConn
-            .CommandTimeout = iTrial
+            .CommandTimeout = iTimeout
             .CommandType = ADODB.CommandTypeEnum.adCmdText
 220:        .CommandText = "delete from TreeClasses where ClassID = '" & SqlText(Trim(sClassID)) & "';"
 230:        .Execute()
@@ -292,7 +292,7 @@ ErrorHandler:
 210:    oCmd = New ADODB.Command
         With oCmd
             .ActiveConnection = oConn
-            .CommandTimeout = iTrial
+            .CommandTimeout = iTimeout
             .CommandType = ADODB.CommandTypeEnum.adCmdText
 220:        .CommandText = "delete from LandOwners where Created = #" & SqlDate(dtCreated) & "#;"
 230:        .Execute()

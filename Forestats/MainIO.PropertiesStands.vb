@@ -4,7 +4,7 @@ Partial Public Class MainIO
     ''' <summary>
     ''' Timeout in seconds, shared by every command built in this class.
     ''' </summary>
-    Public Const iTrial As Int32 = 60
+    Public Const iTimeout As Int32 = 60
 #End Region
 
     ''' <summary>
@@ -83,7 +83,7 @@ Partial Public Class MainIO
                 ' one, because AppendParameter adds to whatever oCmd holds.
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = CommandTypeEnum.adCmdText
 420:
                 ' A Created value less than one day after 1/1/1900 marks a row that was never
@@ -143,7 +143,7 @@ ErrorHandler:
 210:
             oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = CommandTypeEnum.adCmdText
 
 220:
@@ -310,7 +310,7 @@ ErrorHandler:
 410:
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = CommandTypeEnum.adCmdText
 420:
                 If DateDiff(DateInterval.Day, #1/1/1900#, drStands("Created")) < 1 Then
@@ -368,7 +368,7 @@ ErrorHandler:
 210:
             oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = CommandTypeEnum.adCmdText
 
 220:

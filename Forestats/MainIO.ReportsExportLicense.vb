@@ -466,7 +466,7 @@ DamnErrorHandler:
             'Setup our command
 410:            oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 420:            If drLicense.Item("ID") = 0 Then
@@ -592,7 +592,7 @@ DamnErrorHandler:
         'Drop our current table
 100:        oCmd = New ADODB.Command
         oCmd.ActiveConnection = oConn
-        oCmd.CommandTimeout = iTrial
+        oCmd.CommandTimeout = iTimeout
         oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 110:        oCmd.CommandText = "delete from CurrentSelection;"
@@ -630,7 +630,7 @@ DamnErrorHandler:
             'Setup our command
 300:            oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 310:            oCmd.CommandText = "insert into CurrentSelection (LandOwner, Property, Stand, Plot, Tree) values (?, ?, ?, ?, ?);"

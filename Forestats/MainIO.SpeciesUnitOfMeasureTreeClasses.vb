@@ -61,7 +61,7 @@ Partial Public Class MainIO
     ''' </summary>
     Public Function SpeciesList() As SortedList
         Dim sSQL As String
-        Dim sl_List As SortedList = New SortedList
+        Dim slList As SortedList = New SortedList
 
         If EstablishConnection() Then
             oRS = New Recordset
@@ -74,14 +74,14 @@ Partial Public Class MainIO
             While Not oRS.EOF
                 ' The code is both key and value; SortedList.Add throws on a repeated key and this
                 ' function has no error handler, so codes must stay unique.
-                sl_List.Add(oRS.Fields("Code").Value, oRS.Fields("Code").Value)
+                slList.Add(oRS.Fields("Code").Value, oRS.Fields("Code").Value)
                 oRS.MoveNext()
             End While
 
             oRS.Close()
         End If
 
-        SpeciesList = sl_List
+        SpeciesList = slList
     End Function
 
     ''' <summary>
@@ -154,7 +154,7 @@ Partial Public Class MainIO
             Else
 410:            oCmd = New Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = adCmdText
 
 420:            If Len(Trim(sOrigCode)) = 0 Then
@@ -213,7 +213,7 @@ PROC_ERR:
         Else
 210:        oCmd = New Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = adCmdText
 
             'Prepare the SQL statement
@@ -377,16 +377,16 @@ PROC_ERR:
     Public Function UnitOfMeasureList() As ArrayList
         Dim dtTempTable As DataTable
         Dim drTempRow As DataRow
-        Dim slList As New ArrayList
+        Dim alList As New ArrayList
         Dim sLastMeasure As String
 
         'Here you add the list of measures offered by the ForeSTats application
-        slList.Add("Doyle Sampling using Mesavage & Girard (16-ft Logs)")
-        slList.Add("Scribner Sampling using Mesavage & Girard (16-ft Logs)")
-        slList.Add("International Sampling using Mesavage & Girard (16-ft Logs)")
-        slList.Add("Doyle Sampling using Mesavage & Girard (12-ft Logs)")
-        slList.Add("Scribner Sampling using Mesavage & Girard (12-ft Logs)")
-        slList.Add("International Sampling using Mesavage & Girard (12-ft Logs)")
+        alList.Add("Doyle Sampling using Mesavage & Girard (16-ft Logs)")
+        alList.Add("Scribner Sampling using Mesavage & Girard (16-ft Logs)")
+        alList.Add("International Sampling using Mesavage & Girard (16-ft Logs)")
+        alList.Add("Doyle Sampling using Mesavage & Girard (12-ft Logs)")
+        alList.Add("Scribner Sampling using Mesavage & Girard (12-ft Logs)")
+        alList.Add("International Sampling using Mesavage & Girard (12-ft Logs)")
 
         dtTempTable = New DataTable
         dtTempTable = UnitOfMeasureUserDefinedDisplayRead()
@@ -404,10 +404,10 @@ PROC_ERR:
             sLastMeasure = "User Defined Unit of Measure"
         End If
 
-        slList.Add(sLastMeasure)
+        alList.Add(sLastMeasure)
 
         'Return the list of values
-        UnitOfMeasureList = slList
+        UnitOfMeasureList = alList
     End Function
 
     ''' <summary>
@@ -437,7 +437,7 @@ PROC_ERR:
             Else
 310:            oCmd = New Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = adCmdText
 
 320:            If drUnitOfMeasure("ID") = 0 Then
@@ -522,7 +522,7 @@ PROC_ERR:
     ''' </summary>
     Public Function TreeClassesList() As SortedList
         Dim sSQL As String
-        Dim sl_List As SortedList = New SortedList
+        Dim slList As SortedList = New SortedList
 
         If EstablishConnection() Then
 
@@ -534,14 +534,14 @@ PROC_ERR:
 
             If Not oRS.EOF Then oRS.MoveFirst()
             While Not oRS.EOF
-                sl_List.Add(oRS.Fields("ClassID").Value, oRS.Fields("ClassID").Value)
+                slList.Add(oRS.Fields("ClassID").Value, oRS.Fields("ClassID").Value)
                 oRS.MoveNext()
             End While
 
             oRS.Close()
         End If
 
-        TreeClassesList = sl_List
+        TreeClassesList = slList
     End Function
 
     ''' <summary>
@@ -550,7 +550,7 @@ PROC_ERR:
     ''' </summary>
     Public Function TreeClassesNonTimberList() As SortedList
         Dim sSQL As String
-        Dim sl_List As SortedList = New SortedList
+        Dim slList As SortedList = New SortedList
 
         If EstablishConnection() Then
             oRS = New Recordset
@@ -562,21 +562,21 @@ PROC_ERR:
 
             If Not oRS.EOF Then oRS.MoveFirst()
             While Not oRS.EOF
-                sl_List.Add(oRS.Fields("ClassID").Value, oRS.Fields("ClassID").Value)
+                slList.Add(oRS.Fields("ClassID").Value, oRS.Fields("ClassID").Value)
                 oRS.MoveNext()
             End While
 
             oRS.Close()
         End If
 
-        TreeClassesNonTimberList = sl_List
+        TreeClassesNonTimberList = slList
     End Function
 
     Public Function TreeClassesTimberList() As SortedList
         'This function gets all the tree classes on the tally that are used for species,
         'for you don't get condition codes which are other measurements associated with the timber.
         Dim sSQL As String
-        Dim sl_List As SortedList = New SortedList
+        Dim slList As SortedList = New SortedList
 
         If EstablishConnection() Then
             oRS = New Recordset
@@ -588,14 +588,14 @@ PROC_ERR:
 
             If Not oRS.EOF Then oRS.MoveFirst()
             While Not oRS.EOF
-                sl_List.Add(oRS.Fields("ClassID").Value, oRS.Fields("ClassID").Value)
+                slList.Add(oRS.Fields("ClassID").Value, oRS.Fields("ClassID").Value)
                 oRS.MoveNext()
             End While
 
             oRS.Close()
         End If
 
-        TreeClassesTimberList = sl_List
+        TreeClassesTimberList = slList
     End Function
 
     ''' <summary>
@@ -658,7 +658,7 @@ PROC_ERR:
             Else
 410:            oCmd = New Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = adCmdText
 
 420:            If Len(Trim(sOrigClassID)) = 0 Then

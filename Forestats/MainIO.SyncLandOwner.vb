@@ -105,7 +105,7 @@ Err_sync:
                 oCmd = New ADODB.Command
                 With oCmd
                     .ActiveConnection = oRemoteConn
-                    .CommandTimeout = iTrial
+                    .CommandTimeout = iTimeout
                     .CommandType = ADODB.CommandTypeEnum.adCmdText
                     .CommandText = "insert into LandOwners (Name,AddressLine1,AddressLine2,City,State,PostalCode,Phone,EmailAddress,Created,LastUpdate) values ('" & SqlText(LclLndOwnersRS.Fields("Name").Value) & "','" & SqlText(LclLndOwnersRS.Fields("AddressLine1").Value) & "','" & SqlText(LclLndOwnersRS.Fields("AddressLine2").Value) & "','" & SqlText(LclLndOwnersRS.Fields("City").Value) & "','" & SqlText(LclLndOwnersRS.Fields("State").Value) & "','" & SqlText(LclLndOwnersRS.Fields("PostalCode").Value) & "','" & SqlText(LclLndOwnersRS.Fields("Phone").Value) & "','" & SqlText(LclLndOwnersRS.Fields("EmailAddress").Value) & "','" & LclLndOwnersRS.Fields("Created").Value & "','" & LclLndOwnersRS.Fields("LastUpdate").Value & "');"
                     .Execute()
@@ -121,7 +121,7 @@ Err_sync:
                     oCmd = New ADODB.Command
                     With oCmd
                         .ActiveConnection = oRemoteConn
-                        .CommandTimeout = iTrial
+                        .CommandTimeout = iTimeout
                         .CommandType = ADODB.CommandTypeEnum.adCmdText
                         .CommandText = "Update LandOwners" & _
                                        " set Name = '" & SqlText(LclLndOwnersRS.Fields("Name").Value) & _
@@ -144,7 +144,7 @@ Err_sync:
                     oCmd = New ADODB.Command
                     With oCmd
                         .ActiveConnection = oConn
-                        .CommandTimeout = iTrial
+                        .CommandTimeout = iTimeout
                         .CommandType = ADODB.CommandTypeEnum.adCmdText
                         .CommandText = "Update LandOwners" & _
                                        " set Name = '" & SqlText(RmtLndOwnersRS.Fields("Name").Value) & _
@@ -192,7 +192,7 @@ Err_sync:
                 oCmd = New ADODB.Command
                 With oCmd
                     .ActiveConnection = oConn
-                    .CommandTimeout = iTrial
+                    .CommandTimeout = iTimeout
                     .CommandType = ADODB.CommandTypeEnum.adCmdText
                     .CommandText = "insert into LandOwners (Name,AddressLine1,AddressLine2,City,State,PostalCode,Phone,EmailAddress,Created,LastUpdate) values ('" & SqlText(RmtLndOwnersRS.Fields("Name").Value) & "','" & SqlText(RmtLndOwnersRS.Fields("AddressLine1").Value) & "','" & SqlText(RmtLndOwnersRS.Fields("AddressLine2").Value) & "','" & SqlText(RmtLndOwnersRS.Fields("City").Value) & "','" & SqlText(RmtLndOwnersRS.Fields("State").Value) & "','" & SqlText(RmtLndOwnersRS.Fields("PostalCode").Value) & "','" & SqlText(RmtLndOwnersRS.Fields("Phone").Value) & "','" & SqlText(RmtLndOwnersRS.Fields("EmailAddress").Value) & "','" & RmtLndOwnersRS.Fields("Created").Value & "','" & RmtLndOwnersRS.Fields("LastUpdate").Value & "');"
                     .Execute()

@@ -45,7 +45,7 @@ Partial Public Class MainIO
                 'No soccess at the remote database for the current plot
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oRemoteConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 oCmd.CommandText = "insert into Plots (Notes,Stand,Created,LastUpdate) values (?,?,?,?);"
                 ' Values follow the column list, so Created comes before LastUpdate here.
@@ -59,7 +59,7 @@ Partial Public Class MainIO
                     'There is a remote plot but is not sync with the local
                     oCmd = New ADODB.Command
                     oCmd.ActiveConnection = oRemoteConn
-                    oCmd.CommandTimeout = iTrial
+                    oCmd.CommandTimeout = iTimeout
                     oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                     oCmd.CommandText = "Update Plots set " & _
                                        "Notes = ?, " & _
@@ -78,7 +78,7 @@ Partial Public Class MainIO
                     'The remote plot is newer than the local plot
                     oCmd = New ADODB.Command
                     oCmd.ActiveConnection = oConn
-                    oCmd.CommandTimeout = iTrial
+                    oCmd.CommandTimeout = iTimeout
                     oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                     oCmd.CommandText = "Update Plots set " & _
                                        "Notes = ?, " & _
@@ -116,7 +116,7 @@ Partial Public Class MainIO
                 'No sucess at the local database for the current plot
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 oCmd.CommandText = "insert into Plots (Notes,Stand,Created,LastUpdate) values (?,?,?,?);"
                 oCmd.Execute(, New Object() {rs1.Fields("Notes").Value, _

@@ -65,7 +65,7 @@ Partial Public Class MainIO
         oCmd = New ADODB.Command
         With oCmd
           .ActiveConnection = oRemoteConn
-          .CommandTimeout = iTrial
+          .CommandTimeout = iTimeout
           .CommandType = ADODB.CommandTypeEnum.adCmdText
           ' Created and LastUpdate are copied unchanged so the new row keeps the key it is matched
           ' on and the stamp it is compared by in later runs.
@@ -92,7 +92,7 @@ Partial Public Class MainIO
             ' update runs and nothing is counted.
             With oCmd
                .ActiveConnection = oRemoteConn
-               .CommandTimeout = iTrial
+               .CommandTimeout = iTimeout
                .CommandType = ADODB.CommandTypeEnum.adCmdText
                .CommandText = "Update Properties set Description = '" & SyncSqlText(oRst.Fields("Description").Value) _
                         & "', Section = '" & SyncSqlText(oRst.Fields("Section").Value) _
@@ -116,7 +116,7 @@ Partial Public Class MainIO
             ' value.
             With oCmd
                .ActiveConnection = oConn
-               .CommandTimeout = iTrial
+               .CommandTimeout = iTimeout
                .CommandType = ADODB.CommandTypeEnum.adCmdText
                .CommandText = "Update Properties set Description = '" & SyncSqlText(oRsr.Fields("Description").Value) _
                         & "', Section = '" & SyncSqlText(oRsr.Fields("Section").Value) _
@@ -166,7 +166,7 @@ Partial Public Class MainIO
         oCmd = New ADODB.Command
         With oCmd
           .ActiveConnection = oConn
-          .CommandTimeout = iTrial
+          .CommandTimeout = iTimeout
           .CommandType = ADODB.CommandTypeEnum.adCmdText
           .CommandText = "insert into Properties (Description,Section,Township,County,LandOwner,Created,LastUpdate,Range,State,Timber) values ('" _
                    & SyncSqlText(oRsr.Fields("Description").Value) & "','" _

@@ -42,7 +42,7 @@ Partial Public Class MainIO
 230:         If oDescRemote.EOF Then
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oRemoteConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 ' 1 is adCmdText, so CommandText runs as a literal SQL statement.
                 oCmd.CommandType = 1
                 oCmd.CommandText = "insert into Stands " & _
@@ -57,7 +57,7 @@ Partial Public Class MainIO
 240:             If CDate(oDescRemote.Fields("LastUpdate").Value) < CDate(oDesc.Fields("LastUpdate").Value) Then
                     oCmd = New ADODB.Command
                     oCmd.ActiveConnection = oRemoteConn
-                    oCmd.CommandTimeout = iTrial
+                    oCmd.CommandTimeout = iTimeout
                     oCmd.CommandType = 1
                     oCmd.CommandText = "Update Stands set " & _
                     "Description = '" & QuoteSql(oDesc.Fields("Description").Value) & "'," & _
@@ -80,7 +80,7 @@ Partial Public Class MainIO
 250:             If CDate(oDescRemote.Fields("LastUpdate").Value) > CDate(oDesc.Fields("LastUpdate").Value) Then
                     oCmd = New ADODB.Command
                     oCmd.ActiveConnection = oConn
-                    oCmd.CommandTimeout = iTrial
+                    oCmd.CommandTimeout = iTimeout
                     oCmd.CommandType = 1
                     oCmd.CommandText = "Update Stands set " & _
                     "Description = '" & QuoteSql(oDescRemote.Fields("Description").Value) & "'," & _
@@ -122,7 +122,7 @@ Partial Public Class MainIO
 330:         If oDesc.EOF Then
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = 1
                 oCmd.CommandText = "insert into Stands " & _
                 "(Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property,StandingTree,Name,PracticeID,PracticeYear) values ('" & _

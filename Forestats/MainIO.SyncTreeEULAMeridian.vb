@@ -42,7 +42,7 @@ Partial Public Class MainIO
 				oCmd = New ADODB.Command
 				With oCmd
 					.ActiveConnection = oRemoteConn
-					.CommandTimeout = iTrial
+					.CommandTimeout = iTimeout
 					.CommandType = ADODB.CommandTypeEnum.adCmdText
 					.CommandText = "insert into Trees " & _
 					"(SpeciesCode,ClassID,DBH,Length,TenYear,Quantity,TaperFactor,Plot,Created,LastUpdate,TreeID) values " & _
@@ -61,7 +61,7 @@ Partial Public Class MainIO
 					oCmd = New ADODB.Command
 					With oCmd
 						.ActiveConnection = oRemoteConn
-						.CommandTimeout = iTrial
+						.CommandTimeout = iTimeout
 						.CommandType = ADODB.CommandTypeEnum.adCmdText
 						.CommandText = "Update Trees set " & _
 							"SpeciesCode = ?, " & _
@@ -87,7 +87,7 @@ Partial Public Class MainIO
 					oCmd = New ADODB.Command
 					With oCmd
 						.ActiveConnection = oConn
-						.CommandTimeout = iTrial
+						.CommandTimeout = iTimeout
 						.CommandType = ADODB.CommandTypeEnum.adCmdText
 						.CommandText = "Update Trees set " & _
 							"SpeciesCode = ?, " & _
@@ -136,7 +136,7 @@ Partial Public Class MainIO
 				oCmd = New ADODB.Command
 				With oCmd
 					.ActiveConnection = oConn
-					.CommandTimeout = iTrial
+					.CommandTimeout = iTimeout
 					.CommandType = ADODB.CommandTypeEnum.adCmdText
 					.CommandText = "insert into Trees " & _
 					"(SpeciesCode,ClassID,DBH,Length,TenYear,Quantity,TaperFactor,Plot,Created,LastUpdate,TreeID) values " & _
@@ -228,7 +228,7 @@ proc_err:
 		oCmd = New ADODB.Command
 		With oCmd
 			.ActiveConnection = oConn
-			.CommandTimeout = iTrial
+			.CommandTimeout = iTimeout
 			.CommandType = ADODB.CommandTypeEnum.adCmdText
 		End With
 210:

@@ -56,7 +56,7 @@ Partial Public Class MainIO
                 dAveDiameterByClass = dAveDiameterByClass / oRs1.Fields(lEstimate).Value
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
-                oCmd.CommandTimeout = iTrial 'Specify a time of 60 seconds for the command to complete
+                oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 ' Str always writes a period as the decimal separator, whatever the regional
                 ' settings. Trim drops the leading space Str puts before positive numbers, so the
@@ -119,7 +119,7 @@ Partial Public Class MainIO
                 dAveDiameterByClassSpecies = dAveDiameterByClassSpecies / oRs1.Fields(lEstimate).Value
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
-                oCmd.CommandTimeout = iTrial 'Specify a time of 60 seconds for the command to complete
+                oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 oCmd.CommandText = "update TreesCalc set AveDiameterByClassSpecies = " & Trim(Str(dAveDiameterByClassSpecies)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
                 oCmd.Execute()
@@ -175,7 +175,7 @@ Partial Public Class MainIO
             Do While oRs2.EOF = False
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
-                oCmd.CommandTimeout = iTrial 'Specify a time of 60 seconds for the command to complete
+                oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 ' Every tree in the stand gets the same stand total, written one row at a time.
                 oCmd.CommandText = "update TreesCalc set TotalNo = " & Trim(Str(oRs1.Fields(lEstimate).Value)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
@@ -231,7 +231,7 @@ Partial Public Class MainIO
             Do While oRs2.EOF = False
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
-                oCmd.CommandTimeout = iTrial 'Specify a time of 60 seconds for the command to complete
+                oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 ' Every tree in the class gets the same class total; the class filter is in the
                 ' join above.
@@ -276,7 +276,7 @@ Partial Public Class MainIO
         Do While oRs1.EOF = False
             oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
-            oCmd.CommandTimeout = iTrial 'Specify a time of 60 seconds for the command to complete
+            oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
             oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
             ' Column 2 is the per-tree volume sum. It is written back to every TreesCalcTimber row
             ' of that tree.
@@ -308,7 +308,7 @@ Partial Public Class MainIO
 
 110:    oCmd = New ADODB.Command
 120:    oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
-        oCmd.CommandTimeout = iTrial 'Specify a time of 60 seconds for the command to complete
+        oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
         oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 130:    oCmd.CommandText = "delete from TreesCalc;"
@@ -339,7 +339,7 @@ errHandler:
 
 110:    oCmd = New ADODB.Command
 120:    oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
-        oCmd.CommandTimeout = iTrial 'Specify a time of 60 seconds for the command to complete
+        oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
         oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 130:    oCmd.CommandText = "delete from TreesCalcTimber;"

@@ -82,7 +82,7 @@ Partial Public Class MainIO
 
 210:        oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = CommandTypeEnum.adCmdText
 
 220:        oCmd.CommandText = "delete from UnitOfMeasureUserDefined;"
@@ -170,7 +170,7 @@ ErrorHandler:
             ' The inserts below put the values into the SQL unquoted. Each column must hold a
             ' value whose text form the database accepts as a literal.
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = CommandTypeEnum.adCmdText
 
 310:        For Each drUnitOfMeasureUserDefined In dtUnitOfMeasureUserDefined.Rows
@@ -206,7 +206,7 @@ ErrorHandler:
 
 210:        oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = CommandTypeEnum.adCmdText
 
 220:        oCmd.CommandText = "delete from UnitOfMeasureUserDefinedDisplay;"
@@ -279,7 +279,7 @@ ErrorHandler:
                 iCounter = iCounter + 1
 310:            oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = CommandTypeEnum.adCmdText
 
 320:            oCmd.CommandText = "insert into UnitOfMeasureUserDefinedDisplay (16ft,DisplayName) values (" & drUnitOfMeasureUserDefinedDisplay("16ft") & ",'" & Replace(drUnitOfMeasureUserDefinedDisplay("DisplayName").ToString(), "'", "''") & "');"
@@ -397,7 +397,7 @@ ErrorHandler:
             Else
 310:            oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
-                oCmd.CommandTimeout = iTrial
+                oCmd.CommandTimeout = iTimeout
                 oCmd.CommandType = CommandTypeEnum.adCmdText
 
 320:            If drPractice("PracticeID") = 0 Then
@@ -433,7 +433,7 @@ ErrorHandler:
 
 210:        oCmd = New ADODB.Command
             oCmd.ActiveConnection = oConn
-            oCmd.CommandTimeout = iTrial
+            oCmd.CommandTimeout = iTimeout
             oCmd.CommandType = CommandTypeEnum.adCmdText
 
 220:        oCmd.CommandText = "delete from Practices where PracticeID = " & Trim(Str(iPracticeID)) & ";"

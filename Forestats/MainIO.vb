@@ -35,9 +35,9 @@ Partial Public Class MainIO
       EstablishConnection = True
     Else
       Try
-        ' iTrial is used as seconds for both the command and connection timeouts.
-        oConn.CommandTimeout = iTrial
-        oConn.ConnectionTimeout = iTrial
+        ' iTimeout is used as seconds for both the command and connection timeouts.
+        oConn.CommandTimeout = iTimeout
+        oConn.ConnectionTimeout = iTimeout
         oConn.Open(sConnect, , sPassword)
         EstablishConnection = True
       Catch ex As Exception
@@ -64,8 +64,8 @@ Partial Public Class MainIO
       ' The caller supplies the .mdb path, which is appended directly after "DBQ=".
       Dim sConnectString As String = sRemoteConnect & sMDB
       Try
-        oRemoteConn.CommandTimeout = iTrial
-        oRemoteConn.ConnectionTimeout = iTrial
+        oRemoteConn.CommandTimeout = iTimeout
+        oRemoteConn.ConnectionTimeout = iTimeout
         oRemoteConn.Open(sConnectString, , sPassword)
         EstablishRemoteConnection = True
       Catch ex As Exception
@@ -177,9 +177,9 @@ Partial Public Class MainIO
 110:
     Dim bResult As Boolean
     Dim iLoc As Integer
-    Dim sPCode1 As String
-    Dim sPCode2 As String
-    Dim sPCode3 As String
+    Dim sZip As String
+    Dim sDash As String
+    Dim sZipPlus As String
     Dim sPCode As String
     Dim sVerifyLast As String
 
@@ -219,11 +219,11 @@ Partial Public Class MainIO
       ElseIf Len(Trim(drSurveyor("PostalCode"))) = 10 Then
         ' A 10-character ZIP+4 such as "12345-6789" is split into 5 digits, a hyphen at position 6
         ' and 4 digits.
-        sPCode1 = Mid(Trim(drSurveyor("PostalCode")), 1, 5)
-        sPCode2 = Mid(Trim(drSurveyor("PostalCode")), 6, 1)
-        sPCode3 = Mid(Trim(drSurveyor("PostalCode")), 7, 4)
+        sZip = Mid(Trim(drSurveyor("PostalCode")), 1, 5)
+        sDash = Mid(Trim(drSurveyor("PostalCode")), 6, 1)
+        sZipPlus = Mid(Trim(drSurveyor("PostalCode")), 7, 4)
 
-        If (StrComp(sPCode2, "-") <> 0) Or (Not IsNumeric(sPCode1)) Or (Not IsNumeric(sPCode3)) Then
+        If (StrComp(sDash, "-") <> 0) Or (Not IsNumeric(sZip)) Or (Not IsNumeric(sZipPlus)) Then
           SurveyorSave = sErrorStatement & "Please verify postal code is entered correctly"
           GoTo ExitRoutine
         End If
@@ -291,7 +291,7 @@ ExitRoutine:
 410:    oCmd = New ADODB.Command
 
         oCmd.ActiveConnection = oConn
-        oCmd.CommandTimeout = iTrial
+        oCmd.CommandTimeout = iTimeout
         oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
 
 420:    If drSurveyor("ID") = 0 Then ' Save is required

@@ -206,13 +206,13 @@ Partial Public Class frmMain
         ' After sorting the dataview for the screen grid Shift rows resorts the underlying dataTable.
         ' Now that datecreated is not the key and can resort we can not use seek
         Dim dr As DataRow()
-        Dim X, Y As Integer
+        Dim X, iAnswer As Integer
 
         ' Answering No moves on without saving. If a save is attempted and fails, the current plot
         ' stays selected.
         If bChange Then
-            Y = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If Y = MsgBoxResult.Yes Then
+            iAnswer = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
+            If iAnswer = MsgBoxResult.Yes Then
                 If Not TreesSaveRtn() Then
                     MsgBox("Error during save", MsgBoxStyle.Critical, "Change Notification")
                     Exit Sub
@@ -226,14 +226,14 @@ Partial Public Class frmMain
             ' Tricky part to locate the next dtPlotSelect from the previous _
             ' Check each row to see if created date is less than dtPlotSelect _
             ' and set larger of this datetime or nextPlotfound.
-            ' for this to work set nextPlot to an early date value to start
-            Dim nextPlot As DateTime = #1/1/1900#
+            ' for this to work set prevPlot to an early date value to start
+            Dim prevPlot As DateTime = #1/1/1900#
             For X = 0 To dr.Length - 1
-                If nextPlot < dr(X)("Created") Then
-                    nextPlot = dr(X)("Created")
+                If prevPlot < dr(X)("Created") Then
+                    prevPlot = dr(X)("Created")
                 End If
             Next
-            dtPlotSelect = nextPlot
+            dtPlotSelect = prevPlot
             PlotsReset()
             txtTreesPlot.Text = txtPlotNotes.Text
             TreesReset()
@@ -247,11 +247,11 @@ Partial Public Class frmMain
         ' After sorting the dataview for the screen grid Shift rows resorts the underlying dataTable.
         ' Now that datecreated is not the key and can resort we can not use seek
         Dim dr As DataRow()
-        Dim X, Y As Integer
+        Dim X, iAnswer As Integer
 
         If bChange Then
-            Y = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If Y = MsgBoxResult.Yes Then
+            iAnswer = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
+            If iAnswer = MsgBoxResult.Yes Then
                 If Not TreesSaveRtn() Then
                     MsgBox("Error during save", MsgBoxStyle.Critical, "Change Notification")
                     Exit Sub
@@ -284,11 +284,11 @@ Partial Public Class frmMain
     Private Sub btnTreeNewPlot_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnTreeNewPlot.Click
         Dim drNew, drFound() As DataRow
         Dim sError, sNotes As String
-        Dim X, Y As Integer
+        Dim X, iAnswer As Integer
 
         If bChange Then
-            Y = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If Y = MsgBoxResult.Yes Then
+            iAnswer = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
+            If iAnswer = MsgBoxResult.Yes Then
                 If Not TreesSaveRtn() Then
                     MsgBox("Error during save", MsgBoxStyle.Critical, "Change Notification")
                     Exit Sub
