@@ -7,51 +7,51 @@ Partial Public Class MainIO
         On Error GoTo ErrorHandler
 100:
 110:
-        Dim lIndex As Integer = 0
-        Dim bResult As Boolean
+        Dim iPos As Integer = 0
+        Dim bUSA As Boolean
 
         Dim sResult As String = ""
 
 200:
-        If Len(Trim(CType(drLandOwners.Item("Name"), String))) = 0 Then
+        If Len(Trim(drLandOwners.Item("Name"))) = 0 Then
             sResult = "Error during save: Please verify name is entered"
         Else
 210:
-            If Len(Trim(CType(drLandOwners.Item("AddressLine1"), String))) = 0 Then
+            If Len(Trim(drLandOwners.Item("AddressLine1"))) = 0 Then
                 sResult = "Error during save: Please verify first line of address is entered"
             Else
 220:
-                If Len(Trim(CType(drLandOwners.Item("City"), String))) = 0 Then
+                If Len(Trim(drLandOwners.Item("City"))) = 0 Then
                     sResult = "Error during save: Please verify city is entered"
                 Else
 230:
-                    If Not Len(Trim(CType(drLandOwners.Item("State"), String))) = 2 Then
+                    If Not Len(Trim(drLandOwners.Item("State"))) = 2 Then
                         sResult = "Error during save: Please verify state is entered"
                     Else
 240:
-                        bResult = StatesCheckUSA(Trim(CType(drLandOwners.Item("State"), String)))
+                        bUSA = StatesCheckUSA(Trim(drLandOwners.Item("State")))
 250:
-                        If bResult Then
-                            If Len(Trim(CType(drLandOwners.Item("PostalCode"), String))) = 5 Then
-                                If Not Trim(CType(drLandOwners.Item("PostalCode"), String)) Like "#####" Then
+                        If bUSA Then
+                            If Len(Trim(drLandOwners.Item("PostalCode"))) = 5 Then
+                                If Not Trim(drLandOwners.Item("PostalCode")) Like "#####" Then
                                     sResult = "Error during save: Please verify postal code is entered correctly"
                                     GoTo ErrorSuppress
                                 Else
                                     GoTo NoError
                                 End If
                             Else
-                                If Not Len(Trim(CType(drLandOwners.Item("PostalCode"), String))) = 10 Then
+                                If Not Len(Trim(drLandOwners.Item("PostalCode"))) = 10 Then
                                     GoTo NoPostal
                                 Else
-                                    Dim sFive As String
+                                    Dim sZip As String
                                     Dim sDash As String
-                                    Dim sFour As String
+                                    Dim sZipPlus As String
 
-                                    sFive = Mid(Trim(CType(drLandOwners.Item("PostalCode"), String)), 1, 5)
-                                    sDash = Mid(Trim(CType(drLandOwners.Item("PostalCode"), String)), 6, 1)
-                                    sFour = Mid(Trim(CType(drLandOwners.Item("PostalCode"), String)), 7, 4)
+                                    sZip = Mid(Trim(drLandOwners.Item("PostalCode")), 1, 5)
+                                    sDash = Mid(Trim(drLandOwners.Item("PostalCode")), 6, 1)
+                                    sZipPlus = Mid(Trim(drLandOwners.Item("PostalCode")), 7, 4)
 
-                                    If Not StrComp(sDash, "-") = 0 Or Not IsNumeric(sFive) Or Not IsNumeric(sFour) Then
+                                    If Not StrComp(sDash, "-") = 0 Or Not IsNumeric(sZip) Or Not IsNumeric(sZipPlus) Then
                                         sResult = "Error during save: Please verify postal code is entered correctly"
                                         GoTo ErrorSuppress
                                     Else
@@ -61,21 +61,21 @@ Partial Public Class MainIO
                             End If
                         End If
 
-                        Dim sPCode As String
+                        Dim sPostalCode As String
 
                         drLandOwners.Item("PostalCode") = Trim(UCase(drLandOwners.Item("PostalCode")))
                         If Len(drLandOwners.Item("PostalCode")) = 7 Then
-                            sPCode = Trim(CType(drLandOwners.Item("PostalCode"), String))
-                            lIndex = InStr(sPCode, " ")
-                            If lIndex = 4 Then
-                                lIndex = InStrRev(sPCode, " ")
-                                If lIndex = 4 Then
-                                    If Not IsNumeric(Mid(CType(drLandOwners.Item("PostalCode"), String), 1, 1)) And _
-                                        IsNumeric(Mid(CType(drLandOwners.Item("PostalCode"), String), 2, 1)) And _
-                                        Not IsNumeric(Mid(CType(drLandOwners.Item("PostalCode"), String), 3, 1)) And _
-                                            IsNumeric(Mid(CType(drLandOwners.Item("PostalCode"), String), 5, 1)) And _
-                                        Not IsNumeric(Mid(CType(drLandOwners.Item("PostalCode"), String), 6, 1)) And _
-                                            IsNumeric(Mid(CType(drLandOwners.Item("PostalCode"), String), 7, 1)) Then
+                            sPostalCode = Trim(drLandOwners.Item("PostalCode"))
+                            iPos = InStr(sPostalCode, " ")
+                            If iPos = 4 Then
+                                iPos = InStrRev(sPostalCode, " ")
+                                If iPos = 4 Then
+                                    If Not IsNumeric(Mid(drLandOwners.Item("PostalCode"), 1, 1)) And _
+                                        IsNumeric(Mid(drLandOwners.Item("PostalCode"), 2, 1)) And _
+                                        Not IsNumeric(Mid(drLandOwners.Item("PostalCode"), 3, 1)) And _
+                                            IsNumeric(Mid(drLandOwners.Item("PostalCode"), 5, 1)) And _
+                                        Not IsNumeric(Mid(drLandOwners.Item("PostalCode"), 6, 1)) And _
+                                            IsNumeric(Mid(drLandOwners.Item("PostalCode"), 7, 1)) Then
                                         GoTo NoError
                                     End If
                                 End If
@@ -89,12 +89,12 @@ NoPostal:
 NoError:
 
 260:
-                        If Len(Trim(CType(drLandOwners.Item("Phone"), String))) = 0 Then
+                        If Len(Trim(drLandOwners.Item("Phone"))) = 0 Then
                             sResult = "Error during save: Please verify phone number is entered"
                         Else
 270:
-                            If Len(Trim(CType(drLandOwners.Item("EMailAddress"), String))) > 0 Then
-                                If InStr(CType(drLandOwners.Item("EMailAddress"), String), "@") = 0 Then
+                            If Len(Trim(drLandOwners.Item("EMailAddress"))) > 0 Then
+                                If InStr(drLandOwners.Item("EMailAddress"), "@") = 0 Then
                                     sResult = "Error during save: Please verify e-mail is entered correctly"
                                     GoTo ErrorSuppress
                                 End If
@@ -104,14 +104,14 @@ NoError:
                             Dim drCopy As DataRow = drLandOwners.Table.NewRow
                             drCopy.ItemArray = drLandOwners.ItemArray
                             drLandOwners = drCopy
-                            drLandOwners.Item("Name") = Replace(CType(drLandOwners.Item("Name"), String), "'", "''")
-                            drLandOwners.Item("AddressLine1") = Replace(CType(drLandOwners.Item("AddressLine1"), String), "'", "''")
-                            drLandOwners.Item("AddressLine2") = Replace(CType(drLandOwners.Item("AddressLine2"), String), "'", "''")
-                            drLandOwners.Item("City") = Replace(CType(drLandOwners.Item("City"), String), "'", "''")
-                            drLandOwners.Item("State") = Replace(CType(drLandOwners.Item("State"), String), "'", "''")
-                            drLandOwners.Item("PostalCode") = Replace(CType(drLandOwners.Item("PostalCode"), String), "'", "''")
-                            drLandOwners.Item("Phone") = Replace(CType(drLandOwners.Item("Phone"), String), "'", "''")
-                            drLandOwners.Item("EMailAddress") = Replace(CType(drLandOwners.Item("EMailAddress"), String), "'", "''")
+                            drLandOwners.Item("Name") = Replace(drLandOwners.Item("Name"), "'", "''")
+                            drLandOwners.Item("AddressLine1") = Replace(drLandOwners.Item("AddressLine1"), "'", "''")
+                            drLandOwners.Item("AddressLine2") = Replace(drLandOwners.Item("AddressLine2"), "'", "''")
+                            drLandOwners.Item("City") = Replace(drLandOwners.Item("City"), "'", "''")
+                            drLandOwners.Item("State") = Replace(drLandOwners.Item("State"), "'", "''")
+                            drLandOwners.Item("PostalCode") = Replace(drLandOwners.Item("PostalCode"), "'", "''")
+                            drLandOwners.Item("Phone") = Replace(drLandOwners.Item("Phone"), "'", "''")
+                            drLandOwners.Item("EMailAddress") = Replace(drLandOwners.Item("EMailAddress"), "'", "''")
                         End If
                     End If
                 End If
@@ -158,7 +158,7 @@ ErrorSuppress:
                         "EMailAddress = '" & drLandOwners.Item("EMailAddress") & "', " & _
                         "LastUpdate = '" & Now() & "' " & _
                         " where Created = #" & SqlDate(drLandOwners.Item("Created")) & "#;"
-                    sResult = CType(drLandOwners.Item("Created"), String)
+                    sResult = drLandOwners.Item("Created")
                 End If
 
 440:
@@ -179,20 +179,19 @@ ErrorHandler:
     Public Function PropertiesRead(ByVal dtLandOwner As Date) As DataTable
         Dim dtTemp As DataTable
         Dim drTemp As DataRow
-        Dim dcTemp As DataColumn
 
         dtTemp = New DataTable
 
-        dcTemp = dtTemp.Columns.Add("State", Type.GetType("System.String"))
-        dcTemp = dtTemp.Columns.Add("County", Type.GetType("System.String"))
-        dcTemp = dtTemp.Columns.Add("Township", Type.GetType("System.String"))
-        dcTemp = dtTemp.Columns.Add("Range", Type.GetType("System.String"))
-        dcTemp = dtTemp.Columns.Add("Section", Type.GetType("System.String"))
-        dcTemp = dtTemp.Columns.Add("Description", Type.GetType("System.String"))
-        dcTemp = dtTemp.Columns.Add("LandOwner", Type.GetType("System.DateTime"))
-        dcTemp = dtTemp.Columns.Add("Created", Type.GetType("System.DateTime"))
-        dcTemp = dtTemp.Columns.Add("LastUpdate", Type.GetType("System.DateTime"))
-        dcTemp = dtTemp.Columns.Add("Timber", Type.GetType("System.Boolean"))
+        dtTemp.Columns.Add("State", Type.GetType("System.String"))
+        dtTemp.Columns.Add("County", Type.GetType("System.String"))
+        dtTemp.Columns.Add("Township", Type.GetType("System.String"))
+        dtTemp.Columns.Add("Range", Type.GetType("System.String"))
+        dtTemp.Columns.Add("Section", Type.GetType("System.String"))
+        dtTemp.Columns.Add("Description", Type.GetType("System.String"))
+        dtTemp.Columns.Add("LandOwner", Type.GetType("System.DateTime"))
+        dtTemp.Columns.Add("Created", Type.GetType("System.DateTime"))
+        dtTemp.Columns.Add("LastUpdate", Type.GetType("System.DateTime"))
+        dtTemp.Columns.Add("Timber", Type.GetType("System.Boolean"))
 
         If Not EstablishConnection() Then
             Return Nothing

@@ -52,7 +52,7 @@ ErrorHandler:
 #Region "   Read   "
     Public Function PrismsRead() As DataTable
 
-        Dim drTable As DataRow
+        Dim drNewRow As DataRow
         PrismsRead = New DataTable
         PrismsRead.Columns.Add("PrismFactor", Type.GetType("System.Int32"))
         PrismsRead.Columns.Add("PlotRadius", Type.GetType("System.Decimal"))
@@ -74,10 +74,10 @@ ErrorHandler:
             oRS.MoveFirst()
 
             Do While Not oRS.EOF
-                drTable = PrismsRead.NewRow
-                drTable.Item("PrismFactor") = oRS.Fields("PrismFactor").Value
-                drTable.Item("PlotRadius") = oRS.Fields("PlotRadius").Value
-                PrismsRead.Rows.Add(drTable)
+                drNewRow = PrismsRead.NewRow
+                drNewRow.Item("PrismFactor") = oRS.Fields("PrismFactor").Value
+                drNewRow.Item("PlotRadius") = oRS.Fields("PlotRadius").Value
+                PrismsRead.Rows.Add(drNewRow)
                 oRS.MoveNext()
             Loop
         End If
@@ -133,7 +133,7 @@ ErrorHandler:
     End Function
     Public Function SlopesRead() As DataTable
 
-        Dim drTable As DataRow
+        Dim drNewRow As DataRow
         SlopesRead = New DataTable
         SlopesRead.Columns.Add("Slope", Type.GetType("System.Int32"))
         SlopesRead.Columns.Add("Factor", Type.GetType("System.Decimal"))
@@ -155,10 +155,10 @@ ErrorHandler:
             oRS.MoveFirst()
 
             Do While Not oRS.EOF
-                drTable = SlopesRead.NewRow
-                drTable.Item("Slope") = oRS.Fields("Slope").Value
-                drTable.Item("Factor") = oRS.Fields("Factor").Value
-                SlopesRead.Rows.Add(drTable)
+                drNewRow = SlopesRead.NewRow
+                drNewRow.Item("Slope") = oRS.Fields("Slope").Value
+                drNewRow.Item("Factor") = oRS.Fields("Factor").Value
+                SlopesRead.Rows.Add(drNewRow)
                 oRS.MoveNext()
             Loop
         End If
@@ -173,7 +173,7 @@ ErrorHandler:
 
 #Region "   Read   "
     Public Function LandOwnersRead() As DataTable
-        Dim drTable As DataRow
+        Dim drNewRow As DataRow
         LandOwnersRead = New DataTable
         LandOwnersRead.Columns.Add("Name", Type.GetType("System.String"))
         LandOwnersRead.Columns.Add("AddressLine1", Type.GetType("System.String"))
@@ -203,18 +203,18 @@ ErrorHandler:
             oRS.MoveFirst()
 
             Do While Not oRS.EOF
-                drTable = LandOwnersRead.NewRow
-                drTable.Item("Name") = oRS.Fields("Name").Value
-                drTable.Item("AddressLine1") = oRS.Fields("AddressLine1").Value
-                drTable.Item("AddressLine2") = oRS.Fields("AddressLine2").Value
-                drTable.Item("City") = oRS.Fields("City").Value
-                drTable.Item("State") = oRS.Fields("State").Value
-                drTable.Item("PostalCode") = oRS.Fields("PostalCode").Value
-                drTable.Item("Phone") = oRS.Fields("Phone").Value
-                drTable.Item("EMailAddress") = oRS.Fields("EMailAddress").Value
-                drTable.Item("Created") = oRS.Fields("Created").Value
-                drTable.Item("LastUpdate") = oRS.Fields("LastUpdate").Value
-                LandOwnersRead.Rows.Add(drTable)
+                drNewRow = LandOwnersRead.NewRow
+                drNewRow.Item("Name") = oRS.Fields("Name").Value
+                drNewRow.Item("AddressLine1") = oRS.Fields("AddressLine1").Value
+                drNewRow.Item("AddressLine2") = oRS.Fields("AddressLine2").Value
+                drNewRow.Item("City") = oRS.Fields("City").Value
+                drNewRow.Item("State") = oRS.Fields("State").Value
+                drNewRow.Item("PostalCode") = oRS.Fields("PostalCode").Value
+                drNewRow.Item("Phone") = oRS.Fields("Phone").Value
+                drNewRow.Item("EMailAddress") = oRS.Fields("EMailAddress").Value
+                drNewRow.Item("Created") = oRS.Fields("Created").Value
+                drNewRow.Item("LastUpdate") = oRS.Fields("LastUpdate").Value
+                LandOwnersRead.Rows.Add(drNewRow)
                 oRS.MoveNext()
             Loop
         End If
@@ -223,7 +223,7 @@ ErrorHandler:
 
     End Function
     Public Function LandOwnersSearch(ByVal sSearch As String) As DataTable
-        Dim drTable As DataRow
+        Dim drNewRow As DataRow
         LandOwnersSearch = New DataTable
         LandOwnersSearch.Columns.Add("Name", Type.GetType("System.String"))
         LandOwnersSearch.Columns.Add("AddressLine1", Type.GetType("System.String"))
@@ -255,18 +255,18 @@ ErrorHandler:
             oRS.MoveFirst()
 
             Do While Not oRS.EOF
-                drTable = LandOwnersSearch.NewRow
-                drTable.Item("Name") = oRS.Fields("Name").Value
-                drTable.Item("AddressLine1") = oRS.Fields("AddressLine1").Value
-                drTable.Item("AddressLine2") = oRS.Fields("AddressLine2").Value
-                drTable.Item("City") = oRS.Fields("City").Value
-                drTable.Item("State") = oRS.Fields("State").Value
-                drTable.Item("PostalCode") = oRS.Fields("PostalCode").Value
-                drTable.Item("Phone") = oRS.Fields("Phone").Value
-                drTable.Item("EMailAddress") = oRS.Fields("EMailAddress").Value
-                drTable.Item("Created") = oRS.Fields("Created").Value
-                drTable.Item("LastUpdate") = oRS.Fields("LastUpdate").Value
-                LandOwnersSearch.Rows.Add(drTable)
+                drNewRow = LandOwnersSearch.NewRow
+                drNewRow.Item("Name") = oRS.Fields("Name").Value
+                drNewRow.Item("AddressLine1") = oRS.Fields("AddressLine1").Value
+                drNewRow.Item("AddressLine2") = oRS.Fields("AddressLine2").Value
+                drNewRow.Item("City") = oRS.Fields("City").Value
+                drNewRow.Item("State") = oRS.Fields("State").Value
+                drNewRow.Item("PostalCode") = oRS.Fields("PostalCode").Value
+                drNewRow.Item("Phone") = oRS.Fields("Phone").Value
+                drNewRow.Item("EMailAddress") = oRS.Fields("EMailAddress").Value
+                drNewRow.Item("Created") = oRS.Fields("Created").Value
+                drNewRow.Item("LastUpdate") = oRS.Fields("LastUpdate").Value
+                LandOwnersSearch.Rows.Add(drNewRow)
                 oRS.MoveNext()
             Loop
         End If

@@ -28,7 +28,7 @@ Partial Public Class MainIO
 		
 		ReportExtract = False
 		
-		Dim sTmp As String
+		Dim sError As String
 		Dim iFormula As Integer
 		Dim bMetric As Boolean
 		Dim dtUnitOfMeasure As DataTable
@@ -264,11 +264,11 @@ Partial Public Class MainIO
 								
 330:
 								' Save the computed results in the temptreescalc table
-								sTmp = (TreesCalcSave(drTrees.Item("Created"), drTrees.Item("TreeID"), dTreeCount, dAveBasalAreaPerAcre, dTreeVolume, iNumberOfPlots, iTwoInch, dTotalTreeCount))
+								sError = (TreesCalcSave(drTrees.Item("Created"), drTrees.Item("TreeID"), dTreeCount, dAveBasalAreaPerAcre, dTreeVolume, iNumberOfPlots, iTwoInch, dTotalTreeCount))
 								' A non-empty string from the save is an error message. It is
 								' shown, and the extract returns False.
-								If Len(Trim(sTmp)) > 0 Then
-									MsgBox(sTmp, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Error creating Report")
+								If Len(Trim(sError)) > 0 Then
+									MsgBox(sError, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Error creating Report")
 									Exit Function
 								End If
 							End If
@@ -284,43 +284,43 @@ Partial Public Class MainIO
 400:
 		' These totals run only after every tree row has been saved, and in this order. Each
 		' returns error text, and non-empty text ends the extract with False and no message.
-		sTmp = CStr(TreesCalcAveDiameterBySpecies)
-		If Len(Trim(sTmp)) > 0 Then
+		sError = CStr(TreesCalcAveDiameterBySpecies)
+		If Len(Trim(sError)) > 0 Then
 			ReportExtract = False
 			Exit Function
 		End If
 		
 410:
-		sTmp = CStr(TreesCalcAveDiameterByClass)
-		If Len(Trim(sTmp)) > 0 Then
+		sError = CStr(TreesCalcAveDiameterByClass)
+		If Len(Trim(sError)) > 0 Then
 			ReportExtract = False
 			Exit Function
 		End If
 		
 420:
-		sTmp = CStr(TreesCalcAveDiameterByClassSpecies)
-		If Len(Trim(sTmp)) > 0 Then
+		sError = CStr(TreesCalcAveDiameterByClassSpecies)
+		If Len(Trim(sError)) > 0 Then
 			ReportExtract = False
 			Exit Function
 		End If
 		
 430:
-		sTmp = TreesCalcTotalNo
-		If Len(Trim(sTmp)) > 0 Then
+		sError = TreesCalcTotalNo
+		If Len(Trim(sError)) > 0 Then
 			ReportExtract = False
 			Exit Function
 		End If
 		
 440:
-		sTmp = TreesCalcTotalNoByClass
-		If Len(Trim(sTmp)) > 0 Then
+		sError = TreesCalcTotalNoByClass
+		If Len(Trim(sError)) > 0 Then
 			ReportExtract = False
 			Exit Function
 		End If
 		
 450:
-		sTmp = TreesCalcTimberTreeVolume
-		If Len(Trim(sTmp)) > 0 Then
+		sError = TreesCalcTimberTreeVolume
+		If Len(Trim(sError)) > 0 Then
 			ReportExtract = False
 			Exit Function
 		End If
@@ -392,7 +392,7 @@ ExitFunction:
 		Dim drFind() As DataRow
 		Dim dPercentage, dTreeVolume As Decimal
 		Dim iPos As Integer
-		Dim sTmp As String
+		Dim sError As String
 		Dim sCreated As String
 		Dim dLogs As Decimal
 		Dim dTaper As Decimal
@@ -471,8 +471,8 @@ ExitFunction:
 			dVolume = System.Math.Round(dVolume, 2)
 			
 340:
-			sTmp = TreesCalcTimberSave(CDate(sCreated), iTreeID, sClassID, 100, dVolume)
-			If Len(Trim(sTmp)) > 0 Then
+			sError = TreesCalcTimberSave(CDate(sCreated), iTreeID, sClassID, 100, dVolume)
+			If Len(Trim(sError)) > 0 Then
 				Exit Function
 			End If
 			
@@ -511,8 +511,8 @@ ExitFunction:
 							dVolume = 0
 						End If
 						dVolume = System.Math.Round(dVolume, 2)
-						sTmp = TreesCalcTimberSave(CDate(sCreated), iTreeID, sClass, dPercentage, dVolume)
-						If Len(Trim(sTmp)) > 0 Then
+						sError = TreesCalcTimberSave(CDate(sCreated), iTreeID, sClass, dPercentage, dVolume)
+						If Len(Trim(sError)) > 0 Then
 							Exit Function
 						End If
 					End If

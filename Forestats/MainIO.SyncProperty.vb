@@ -22,45 +22,39 @@ Partial Public Class MainIO
 
 #Region "Sync Methods"
 
-  Private Function SyncSqlText(ByVal oValue As Object) As String
-    ' Doubles single quotes so the text can sit inside a single-quoted SQL literal. Appending ""
-    ' turns Nothing into an empty string.
-    Return Replace(oValue & "", "'", "''")
-  End Function
-
   ''' <summary>
   ''' Returns how many insert and update statements ran against either database, or -1 after showing
   ''' an error box.
   ''' </summary>
   Private Function SyncProperty() As Integer
     Dim iCount As Integer
-    Dim oRst As ADODB.Recordset
-    Dim oRsr As ADODB.Recordset
+    Dim rsLocal As ADODB.Recordset
+    Dim rsRemote As ADODB.Recordset
     Dim oCmdSQLLOcal As ADODB.Command
     Dim oCmdSQLRemote As ADODB.Command
 
     On Error GoTo errHandler
 100: iCount = 0
-110: oRst = New ADODB.Recordset
-    oRsr = New ADODB.Recordset
+110: rsLocal = New ADODB.Recordset
+    rsRemote = New ADODB.Recordset
     oCmdSQLLOcal = New ADODB.Command
     oCmdSQLRemote = New ADODB.Command
 
-200: oRst = New ADODB.Recordset
-    oRst.CursorLocation = CursorLocationEnum.adUseClient
-    oRst.CursorType = CursorTypeEnum.adOpenDynamic
-    oRst.LockType = LockTypeEnum.adLockOptimistic
-    oRst = oConn.Execute("select * from Properties order by Created;")
+200: rsLocal = New ADODB.Recordset
+    rsLocal.CursorLocation = CursorLocationEnum.adUseClient
+    rsLocal.CursorType = CursorTypeEnum.adOpenDynamic
+    rsLocal.LockType = LockTypeEnum.adLockOptimistic
+    rsLocal = oConn.Execute("select * from Properties order by Created;")
 
-210: While Not oRst.EOF
-220:  oRsr = New ADODB.Recordset
-      oRsr.CursorLocation = CursorLocationEnum.adUseClient
-      oRsr.CursorType = CursorTypeEnum.adOpenDynamic
-      oRsr.LockType = LockTypeEnum.adLockOptimistic
+210: While Not rsLocal.EOF
+220:  rsRemote = New ADODB.Recordset
+      rsRemote.CursorLocation = CursorLocationEnum.adUseClient
+      rsRemote.CursorType = CursorTypeEnum.adOpenDynamic
+      rsRemote.LockType = LockTypeEnum.adLockOptimistic
       ' Parcels are matched across the two databases only by their Created value, so two parcels
       ' sharing a Created stamp are treated as one record.
-      oRsr = oRemoteConn.Execute("select * from Properties where Created = #" & SqlDate(oRst.Fields("Created").Value) & "#;")
-230:  If oRsr.EOF Then
+      rsRemote = oRemoteConn.Execute("select * from Properties where Created = #" & SqlDate(rsLocal.Fields("Created").Value) & "#;")
+230:  If rsRemote.EOF Then
         'insert lokal ke server
         oCmd = New ADODB.Command
         With oCmd
@@ -70,22 +64,22 @@ Partial Public Class MainIO
           ' Created and LastUpdate are copied unchanged so the new row keeps the key it is matched
           ' on and the stamp it is compared by in later runs.
           .CommandText = "insert into Properties (Description,Section,Township,County,LandOwner,Created,LastUpdate,Range,State,Timber) values ('" _
-                  & SyncSqlText(oRst.Fields("Description").Value) & "','" _
-                  & SyncSqlText(oRst.Fields("Section").Value) & "','" _
-                  & SyncSqlText(oRst.Fields("Township").Value) & "','" _
-                  & SyncSqlText(oRst.Fields("County").Value) & "','" _
-                  & SyncSqlText(oRst.Fields("LandOwner").Value) & "','" _
-                  & oRst.Fields("Created").Value & "','" _
-                  & oRst.Fields("LastUpdate").Value & "','" _
-                  & SyncSqlText(oRst.Fields("Range").Value) & "','" _
-                  & SyncSqlText(oRst.Fields("State").Value) & "'," _
-                  & oRst.Fields("Timber").Value & ");"
+                  & SqlText(rsLocal.Fields("Description").Value) & "','" _
+                  & SqlText(rsLocal.Fields("Section").Value) & "','" _
+                  & SqlText(rsLocal.Fields("Township").Value) & "','" _
+                  & SqlText(rsLocal.Fields("County").Value) & "','" _
+                  & SqlText(rsLocal.Fields("LandOwner").Value) & "','" _
+                  & rsLocal.Fields("Created").Value & "','" _
+                  & rsLocal.Fields("LastUpdate").Value & "','" _
+                  & SqlText(rsLocal.Fields("Range").Value) & "','" _
+                  & SqlText(rsLocal.Fields("State").Value) & "'," _
+                  & rsLocal.Fields("Timber").Value & ");"
           .Execute()
         End With
         ' Each written row adds 1, so one parcel copied in either direction counts once.
         iCount = iCount + 1
       Else
-240:     If CDate(oRsr.Fields("LastUpdate").Value) < CDate(oRst.Fields("LastUpdate").Value) Then
+240:     If CDate(rsRemote.Fields("LastUpdate").Value) < CDate(rsLocal.Fields("LastUpdate").Value) Then
             'update dari lokal ke server
             oCmd = New ADODB.Command
             ' Runs only when the remote LastUpdate is earlier. When both stamps are equal, neither
@@ -94,22 +88,22 @@ Partial Public Class MainIO
                .ActiveConnection = oRemoteConn
                .CommandTimeout = iTimeout
                .CommandType = ADODB.CommandTypeEnum.adCmdText
-               .CommandText = "Update Properties set Description = '" & SyncSqlText(oRst.Fields("Description").Value) _
-                        & "', Section = '" & SyncSqlText(oRst.Fields("Section").Value) _
-                        & "', Township = '" & SyncSqlText(oRst.Fields("Township").Value) _
-                        & "', County = '" & SyncSqlText(oRst.Fields("County").Value) _
-                        & "', LandOwner = '" & SyncSqlText(oRst.Fields("LandOwner").Value) _
-                        & "', LastUpdate = '" & oRst.Fields("LastUpdate").Value _
-                        & "', Range = '" & SyncSqlText(oRst.Fields("Range").Value) _
-                        & "', State = '" & SyncSqlText(oRst.Fields("State").Value) _
-                        & "', Timber = " & oRst.Fields("Timber").Value _
-                        & " where Created = #" & SqlDate(oRst.Fields("Created").Value) & "#;"
+               .CommandText = "Update Properties set Description = '" & SqlText(rsLocal.Fields("Description").Value) _
+                        & "', Section = '" & SqlText(rsLocal.Fields("Section").Value) _
+                        & "', Township = '" & SqlText(rsLocal.Fields("Township").Value) _
+                        & "', County = '" & SqlText(rsLocal.Fields("County").Value) _
+                        & "', LandOwner = '" & SqlText(rsLocal.Fields("LandOwner").Value) _
+                        & "', LastUpdate = '" & rsLocal.Fields("LastUpdate").Value _
+                        & "', Range = '" & SqlText(rsLocal.Fields("Range").Value) _
+                        & "', State = '" & SqlText(rsLocal.Fields("State").Value) _
+                        & "', Timber = " & rsLocal.Fields("Timber").Value _
+                        & " where Created = #" & SqlDate(rsLocal.Fields("Created").Value) & "#;"
                .Execute()
 
                iCount = iCount + 1
             End With
          End If
-250:     If CDate(oRsr.Fields("LastUpdate").Value) > CDate(oRst.Fields("LastUpdate").Value) Then
+250:     If CDate(rsRemote.Fields("LastUpdate").Value) > CDate(rsLocal.Fields("LastUpdate").Value) Then
             'update dari server ke lokal
             oCmd = New ADODB.Command
             ' The remote copy is newer here, so it overwrites the local row with the same Created
@@ -118,16 +112,16 @@ Partial Public Class MainIO
                .ActiveConnection = oConn
                .CommandTimeout = iTimeout
                .CommandType = ADODB.CommandTypeEnum.adCmdText
-               .CommandText = "Update Properties set Description = '" & SyncSqlText(oRsr.Fields("Description").Value) _
-                        & "', Section = '" & SyncSqlText(oRsr.Fields("Section").Value) _
-                        & "', Township = '" & SyncSqlText(oRsr.Fields("Township").Value) _
-                        & "', County = '" & SyncSqlText(oRsr.Fields("County").Value) _
-                        & "', LandOwner = '" & SyncSqlText(oRsr.Fields("LandOwner").Value) _
-                        & "', LastUpdate = '" & oRsr.Fields("LastUpdate").Value _
-                        & "', Range = '" & SyncSqlText(oRsr.Fields("Range").Value) _
-                        & "', State = '" & SyncSqlText(oRsr.Fields("State").Value) _
-                        & "', Timber = " & oRsr.Fields("Timber").Value _
-                        & " where Created = #" & SqlDate(oRsr.Fields("Created").Value) & "#;"
+               .CommandText = "Update Properties set Description = '" & SqlText(rsRemote.Fields("Description").Value) _
+                        & "', Section = '" & SqlText(rsRemote.Fields("Section").Value) _
+                        & "', Township = '" & SqlText(rsRemote.Fields("Township").Value) _
+                        & "', County = '" & SqlText(rsRemote.Fields("County").Value) _
+                        & "', LandOwner = '" & SqlText(rsRemote.Fields("LandOwner").Value) _
+                        & "', LastUpdate = '" & rsRemote.Fields("LastUpdate").Value _
+                        & "', Range = '" & SqlText(rsRemote.Fields("Range").Value) _
+                        & "', State = '" & SqlText(rsRemote.Fields("State").Value) _
+                        & "', Timber = " & rsRemote.Fields("Timber").Value _
+                        & " where Created = #" & SqlDate(rsRemote.Fields("Created").Value) & "#;"
                .Execute()
 
                iCount = iCount + 1
@@ -136,32 +130,32 @@ Partial Public Class MainIO
 
       End If
 
-299:  oRsr.Close()
-      oRsr = Nothing
+299:  rsRemote.Close()
+      rsRemote = Nothing
 
-      oRst.MoveNext()
+      rsLocal.MoveNext()
     End While
 
-    oRst.Close()
-    oRst = Nothing
+    rsLocal.Close()
+    rsLocal = Nothing
 
     'cari yang ada di server tapi ga ada di local
-300: oRsr = New ADODB.Recordset
-    oRsr.CursorLocation = CursorLocationEnum.adUseClient
-    oRsr.CursorType = CursorTypeEnum.adOpenDynamic
-    oRsr.LockType = LockTypeEnum.adLockOptimistic
+300: rsRemote = New ADODB.Recordset
+    rsRemote.CursorLocation = CursorLocationEnum.adUseClient
+    rsRemote.CursorType = CursorTypeEnum.adOpenDynamic
+    rsRemote.LockType = LockTypeEnum.adLockOptimistic
     ' This second pass only inserts. Rows copied to the remote side in the first pass now find a
     ' local match and are skipped, and newer-wins updates were already settled above.
-    oRsr = oRemoteConn.Execute("select * from Properties order by Created;")
+    rsRemote = oRemoteConn.Execute("select * from Properties order by Created;")
 
-310: While Not oRsr.EOF
-320:  oRst = New ADODB.Recordset
-      oRst.CursorLocation = CursorLocationEnum.adUseClient
-      oRst.CursorType = CursorTypeEnum.adOpenDynamic
-      oRst.LockType = LockTypeEnum.adLockOptimistic
-      oRst = oConn.Execute("select * from Properties where Created = #" & SqlDate(oRsr.Fields("Created").Value) & "#;")
+310: While Not rsRemote.EOF
+320:  rsLocal = New ADODB.Recordset
+      rsLocal.CursorLocation = CursorLocationEnum.adUseClient
+      rsLocal.CursorType = CursorTypeEnum.adOpenDynamic
+      rsLocal.LockType = LockTypeEnum.adLockOptimistic
+      rsLocal = oConn.Execute("select * from Properties where Created = #" & SqlDate(rsRemote.Fields("Created").Value) & "#;")
 
-330:  If oRst.EOF Then
+330:  If rsLocal.EOF Then
         'insert dari server ke lokal
         oCmd = New ADODB.Command
         With oCmd
@@ -169,16 +163,16 @@ Partial Public Class MainIO
           .CommandTimeout = iTimeout
           .CommandType = ADODB.CommandTypeEnum.adCmdText
           .CommandText = "insert into Properties (Description,Section,Township,County,LandOwner,Created,LastUpdate,Range,State,Timber) values ('" _
-                   & SyncSqlText(oRsr.Fields("Description").Value) & "','" _
-                   & SyncSqlText(oRsr.Fields("Section").Value) & "','" _
-                   & SyncSqlText(oRsr.Fields("Township").Value) & "','" _
-                   & SyncSqlText(oRsr.Fields("County").Value) & "','" _
-                   & SyncSqlText(oRsr.Fields("LandOwner").Value) & "','" _
-                   & oRsr.Fields("Created").Value & "','" _
-                   & oRsr.Fields("LastUpdate").Value & "','" _
-                   & SyncSqlText(oRsr.Fields("Range").Value) & "','" _
-                   & SyncSqlText(oRsr.Fields("State").Value) & "'," _
-                   & oRsr.Fields("Timber").Value & ");"
+                   & SqlText(rsRemote.Fields("Description").Value) & "','" _
+                   & SqlText(rsRemote.Fields("Section").Value) & "','" _
+                   & SqlText(rsRemote.Fields("Township").Value) & "','" _
+                   & SqlText(rsRemote.Fields("County").Value) & "','" _
+                   & SqlText(rsRemote.Fields("LandOwner").Value) & "','" _
+                   & rsRemote.Fields("Created").Value & "','" _
+                   & rsRemote.Fields("LastUpdate").Value & "','" _
+                   & SqlText(rsRemote.Fields("Range").Value) & "','" _
+                   & SqlText(rsRemote.Fields("State").Value) & "'," _
+                   & rsRemote.Fields("Timber").Value & ");"
           .Execute()
 
           iCount = iCount + 1
@@ -186,14 +180,14 @@ Partial Public Class MainIO
         End With
       End If
 
-399:  oRst.Close()
-      oRst = Nothing
+399:  rsLocal.Close()
+      rsLocal = Nothing
 
-      oRsr.MoveNext()
+      rsRemote.MoveNext()
     End While
 
-    oRsr.Close()
-    oRsr = Nothing
+    rsRemote.Close()
+    rsRemote = Nothing
 
 999: SyncProperty = iCount
     Exit Function

@@ -18,128 +18,128 @@ Partial Public Class MainIO
         ' The numeric labels let Err.Erl report which step failed in the message box.
         On Error GoTo vbErrorHandler
 100:     SyncStand = 0
-        Dim oDesc As New ADODB.Recordset
-        Dim oDescRemote As New ADODB.Recordset
-        Dim oDescCmd As ADODB.Command
-        Dim oTmpCmd As ADODB.Command
+        Dim rsLocal As New ADODB.Recordset
+        Dim rsRemote As New ADODB.Recordset
+        Dim cmdLocal As ADODB.Command
+        Dim cmdRemote As ADODB.Command
 
-110:     oDescCmd = New ADODB.Command
-        oTmpCmd = New ADODB.Command
-200:     oDesc = New ADODB.Recordset
-        oDesc.CursorLocation = ADODB.CursorLocationEnum.adUseServer
-        oDesc.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
-        oDesc.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        oDesc = oConn.Execute("select * from Stands order by Created;")
+110:     cmdLocal = New ADODB.Command
+        cmdRemote = New ADODB.Command
+200:     rsLocal = New ADODB.Recordset
+        rsLocal.CursorLocation = ADODB.CursorLocationEnum.adUseServer
+        rsLocal.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
+        rsLocal.LockType = ADODB.LockTypeEnum.adLockOptimistic
+        rsLocal = oConn.Execute("select * from Stands order by Created;")
 
-210:     Do While Not oDesc.EOF
-220:         oDescRemote = New ADODB.Recordset
-            oDescRemote.CursorLocation = ADODB.CursorLocationEnum.adUseServer
-            oDescRemote.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
-            oDescRemote.LockType = ADODB.LockTypeEnum.adLockOptimistic
+210:     Do While Not rsLocal.EOF
+220:         rsRemote = New ADODB.Recordset
+            rsRemote.CursorLocation = ADODB.CursorLocationEnum.adUseServer
+            rsRemote.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
+            rsRemote.LockType = ADODB.LockTypeEnum.adLockOptimistic
             ' Created is the only key that matches a stand across the two databases, so it must be
             ' unique per stand. The updates below never rewrite it.
-            oDescRemote = oRemoteConn.Execute("select * from Stands where Created = #" & SqlDate(oDesc.Fields("Created").Value) & "#;")
-230:         If oDescRemote.EOF Then
+            rsRemote = oRemoteConn.Execute("select * from Stands where Created = #" & SqlDate(rsLocal.Fields("Created").Value) & "#;")
+230:         If rsRemote.EOF Then
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oRemoteConn
                 oCmd.CommandTimeout = iTimeout
                 ' 1 is adCmdText, so CommandText runs as a literal SQL statement.
-                oCmd.CommandType = 1
+                oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 oCmd.CommandText = "insert into Stands " & _
                 "(Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property,StandingTree,Name,PracticeID,PracticeYear) " & _
-                "values ('" & QuoteSql(oDesc.Fields("Description").Value) & "'," & SqlNumber(oDesc.Fields("Acreage").Value) & ",'" & _
-                oDesc.Fields("ReadingDate").Value & "'," & SqlNumber(oDesc.Fields("PrismFactor").Value) & "," & SqlNumber(oDesc.Fields("Slope").Value) & _
-                ",'" & QuoteSql(oDesc.Fields("GPS").Value) & "','" & oDesc.Fields("Created").Value & "','" & oDesc.Fields("LastUpdate").Value & "','" & _
-                QuoteSql(oDesc.Fields("Property").Value) & "'," & oDesc.Fields("StandingTree").Value & ",'" & QuoteSql(oDesc.Fields("Name").Value) & "'," & SqlNumber(oDesc.Fields("PracticeID").Value) & ",'" & QuoteSql(oDesc.Fields("PracticeYear").Value) & "');"
+                "values ('" & SqlText(rsLocal.Fields("Description").Value) & "'," & SqlNumber(rsLocal.Fields("Acreage").Value) & ",'" & _
+                rsLocal.Fields("ReadingDate").Value & "'," & SqlNumber(rsLocal.Fields("PrismFactor").Value) & "," & SqlNumber(rsLocal.Fields("Slope").Value) & _
+                ",'" & SqlText(rsLocal.Fields("GPS").Value) & "','" & rsLocal.Fields("Created").Value & "','" & rsLocal.Fields("LastUpdate").Value & "','" & _
+                SqlText(rsLocal.Fields("Property").Value) & "'," & rsLocal.Fields("StandingTree").Value & ",'" & SqlText(rsLocal.Fields("Name").Value) & "'," & SqlNumber(rsLocal.Fields("PracticeID").Value) & ",'" & SqlText(rsLocal.Fields("PracticeYear").Value) & "');"
                 oCmd.Execute()
                 SyncStand += 1
             Else
-240:             If CDate(oDescRemote.Fields("LastUpdate").Value) < CDate(oDesc.Fields("LastUpdate").Value) Then
+240:             If CDate(rsRemote.Fields("LastUpdate").Value) < CDate(rsLocal.Fields("LastUpdate").Value) Then
                     oCmd = New ADODB.Command
                     oCmd.ActiveConnection = oRemoteConn
                     oCmd.CommandTimeout = iTimeout
-                    oCmd.CommandType = 1
+                    oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                     oCmd.CommandText = "Update Stands set " & _
-                    "Description = '" & QuoteSql(oDesc.Fields("Description").Value) & "'," & _
-                    " Acreage = " & SqlNumber(oDesc.Fields("Acreage").Value) & "," & _
-                    " ReadingDate = '" & oDesc.Fields("ReadingDate").Value & "'," & _
-                    " PrismFactor = " & SqlNumber(oDesc.Fields("PrismFactor").Value) & "," & _
-                    " Slope = " & SqlNumber(oDesc.Fields("Slope").Value) & "," & _
-                    " GPS = '" & QuoteSql(oDesc.Fields("GPS").Value) & "'," & _
-                    " Property = '" & QuoteSql(oDesc.Fields("Property").Value) & "'," & _
-                    " LastUpdate = '" & oDesc.Fields("LastUpdate").Value & "'," & _
-                    " StandingTree = " & oDesc.Fields("StandingTree").Value & "," & _
-                    " Name = '" & QuoteSql(oDesc.Fields("Name").Value) & "'," & _
-                    " PracticeID = " & SqlNumber(oDesc.Fields("PracticeID").Value) & "," & _
-                    " PracticeYear = '" & QuoteSql(oDesc.Fields("PracticeYear").Value) & "'" & _
+                    "Description = '" & SqlText(rsLocal.Fields("Description").Value) & "'," & _
+                    " Acreage = " & SqlNumber(rsLocal.Fields("Acreage").Value) & "," & _
+                    " ReadingDate = '" & rsLocal.Fields("ReadingDate").Value & "'," & _
+                    " PrismFactor = " & SqlNumber(rsLocal.Fields("PrismFactor").Value) & "," & _
+                    " Slope = " & SqlNumber(rsLocal.Fields("Slope").Value) & "," & _
+                    " GPS = '" & SqlText(rsLocal.Fields("GPS").Value) & "'," & _
+                    " Property = '" & SqlText(rsLocal.Fields("Property").Value) & "'," & _
+                    " LastUpdate = '" & rsLocal.Fields("LastUpdate").Value & "'," & _
+                    " StandingTree = " & rsLocal.Fields("StandingTree").Value & "," & _
+                    " Name = '" & SqlText(rsLocal.Fields("Name").Value) & "'," & _
+                    " PracticeID = " & SqlNumber(rsLocal.Fields("PracticeID").Value) & "," & _
+                    " PracticeYear = '" & SqlText(rsLocal.Fields("PracticeYear").Value) & "'" & _
                     " where Created = #" & _
-                    SqlDate(oDesc.Fields("Created").Value) & "#;"
+                    SqlDate(rsLocal.Fields("Created").Value) & "#;"
                     oCmd.Execute()
                     SyncStand += 1
                 End If
-250:             If CDate(oDescRemote.Fields("LastUpdate").Value) > CDate(oDesc.Fields("LastUpdate").Value) Then
+250:             If CDate(rsRemote.Fields("LastUpdate").Value) > CDate(rsLocal.Fields("LastUpdate").Value) Then
                     oCmd = New ADODB.Command
                     oCmd.ActiveConnection = oConn
                     oCmd.CommandTimeout = iTimeout
-                    oCmd.CommandType = 1
+                    oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                     oCmd.CommandText = "Update Stands set " & _
-                    "Description = '" & QuoteSql(oDescRemote.Fields("Description").Value) & "'," & _
-                    " Acreage = " & SqlNumber(oDescRemote.Fields("Acreage").Value) & "," & _
-                    " ReadingDate = '" & oDescRemote.Fields("ReadingDate").Value & "'," & _
-                    " PrismFactor = " & SqlNumber(oDescRemote.Fields("PrismFactor").Value) & "," & _
-                    " Slope = " & SqlNumber(oDescRemote.Fields("Slope").Value) & "," & _
-                    " GPS = '" & QuoteSql(oDescRemote.Fields("GPS").Value) & "'," & _
-                    " Property = '" & QuoteSql(oDescRemote.Fields("Property").Value) & "'," & _
-                    " LastUpdate = '" & oDescRemote.Fields("LastUpdate").Value & "'," & _
-                    " StandingTree = " & oDescRemote.Fields("StandingTree").Value & "," & _
-                    " Name = '" & QuoteSql(oDescRemote.Fields("Name").Value) & "'," & _
-                    " PracticeID = " & SqlNumber(oDescRemote.Fields("PracticeID").Value) & "," & _
-                    " PracticeYear = '" & QuoteSql(oDescRemote.Fields("PracticeYear").Value) & "'" & _
+                    "Description = '" & SqlText(rsRemote.Fields("Description").Value) & "'," & _
+                    " Acreage = " & SqlNumber(rsRemote.Fields("Acreage").Value) & "," & _
+                    " ReadingDate = '" & rsRemote.Fields("ReadingDate").Value & "'," & _
+                    " PrismFactor = " & SqlNumber(rsRemote.Fields("PrismFactor").Value) & "," & _
+                    " Slope = " & SqlNumber(rsRemote.Fields("Slope").Value) & "," & _
+                    " GPS = '" & SqlText(rsRemote.Fields("GPS").Value) & "'," & _
+                    " Property = '" & SqlText(rsRemote.Fields("Property").Value) & "'," & _
+                    " LastUpdate = '" & rsRemote.Fields("LastUpdate").Value & "'," & _
+                    " StandingTree = " & rsRemote.Fields("StandingTree").Value & "," & _
+                    " Name = '" & SqlText(rsRemote.Fields("Name").Value) & "'," & _
+                    " PracticeID = " & SqlNumber(rsRemote.Fields("PracticeID").Value) & "," & _
+                    " PracticeYear = '" & SqlText(rsRemote.Fields("PracticeYear").Value) & "'" & _
                     " where Created = #" & _
-                    SqlDate(oDescRemote.Fields("Created").Value) & "#;"
+                    SqlDate(rsRemote.Fields("Created").Value) & "#;"
                     oCmd.Execute()
                     SyncStand += 1
                 End If
             End If
-299:         oDescRemote.Close()
-            oDescRemote = Nothing
-            oDesc.MoveNext()
+299:         rsRemote.Close()
+            rsRemote = Nothing
+            rsLocal.MoveNext()
         Loop
-        oDesc.Close()
-        oDesc = Nothing
-300:     oDescRemote = New ADODB.Recordset
-        oDescRemote.CursorLocation = ADODB.CursorLocationEnum.adUseServer
-        oDescRemote.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
-        oDescRemote.LockType = ADODB.LockTypeEnum.adLockOptimistic
-        oDescRemote = oRemoteConn.Execute("select * from Stands order by Created;")
+        rsLocal.Close()
+        rsLocal = Nothing
+300:     rsRemote = New ADODB.Recordset
+        rsRemote.CursorLocation = ADODB.CursorLocationEnum.adUseServer
+        rsRemote.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
+        rsRemote.LockType = ADODB.LockTypeEnum.adLockOptimistic
+        rsRemote = oRemoteConn.Execute("select * from Stands order by Created;")
 
-310:     Do While Not oDescRemote.EOF
-320:         oDesc = New ADODB.Recordset
-            oDesc.CursorLocation = ADODB.CursorLocationEnum.adUseServer
-            oDesc.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
-            oDesc.LockType = ADODB.LockTypeEnum.adLockOptimistic
-            oDesc = oConn.Execute("select * from Stands where Created = #" & SqlDate(oDescRemote.Fields("Created").Value) & "#;")
-330:         If oDesc.EOF Then
+310:     Do While Not rsRemote.EOF
+320:         rsLocal = New ADODB.Recordset
+            rsLocal.CursorLocation = ADODB.CursorLocationEnum.adUseServer
+            rsLocal.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
+            rsLocal.LockType = ADODB.LockTypeEnum.adLockOptimistic
+            rsLocal = oConn.Execute("select * from Stands where Created = #" & SqlDate(rsRemote.Fields("Created").Value) & "#;")
+330:         If rsLocal.EOF Then
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
                 oCmd.CommandTimeout = iTimeout
-                oCmd.CommandType = 1
+                oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 oCmd.CommandText = "insert into Stands " & _
                 "(Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property,StandingTree,Name,PracticeID,PracticeYear) values ('" & _
-                QuoteSql(oDescRemote.Fields("Description").Value) & "'," & SqlNumber(oDescRemote.Fields("Acreage").Value) & ",'" & _
-                oDescRemote.Fields("ReadingDate").Value & "'," & SqlNumber(oDescRemote.Fields("PrismFactor").Value) & "," & _
-                SqlNumber(oDescRemote.Fields("Slope").Value) & ",'" & QuoteSql(oDescRemote.Fields("GPS").Value) & "','" & oDescRemote.Fields("Created").Value & "','" & _
-                oDescRemote.Fields("LastUpdate").Value & "','" & QuoteSql(oDescRemote.Fields("Property").Value) & "'," & _
-                oDescRemote.Fields("StandingTree").Value & ",'" & QuoteSql(oDescRemote.Fields("Name").Value) & "'," & SqlNumber(oDescRemote.Fields("PracticeID").Value) & ",'" & QuoteSql(oDescRemote.Fields("PracticeYear").Value) & "');"
+                SqlText(rsRemote.Fields("Description").Value) & "'," & SqlNumber(rsRemote.Fields("Acreage").Value) & ",'" & _
+                rsRemote.Fields("ReadingDate").Value & "'," & SqlNumber(rsRemote.Fields("PrismFactor").Value) & "," & _
+                SqlNumber(rsRemote.Fields("Slope").Value) & ",'" & SqlText(rsRemote.Fields("GPS").Value) & "','" & rsRemote.Fields("Created").Value & "','" & _
+                rsRemote.Fields("LastUpdate").Value & "','" & SqlText(rsRemote.Fields("Property").Value) & "'," & _
+                rsRemote.Fields("StandingTree").Value & ",'" & SqlText(rsRemote.Fields("Name").Value) & "'," & SqlNumber(rsRemote.Fields("PracticeID").Value) & ",'" & SqlText(rsRemote.Fields("PracticeYear").Value) & "');"
                 oCmd.Execute()
                 SyncStand += 1
             End If
-399:         oDesc.Close()
-            oDesc = Nothing
-            oDescRemote.MoveNext()
+399:         rsLocal.Close()
+            rsLocal = Nothing
+            rsRemote.MoveNext()
         Loop
-        oDescRemote.Close()
-        oDescRemote = Nothing
+        rsRemote.Close()
+        rsRemote = Nothing
 999:     Exit Function
 vbErrorHandler:
         ' Returns -1 rather than a partial count, so callers cannot tell how many changes were
@@ -157,11 +157,6 @@ vbErrorHandler:
         ' A number is written with a period whatever the regional settings, and a missing one as Null.
         If value Is Nothing OrElse IsDBNull(value) Then Return "Null"
         Return Trim(Str(value))
-    End Function
-
-    Private Function QuoteSql(ByVal value As Object) As String
-        If value Is Nothing OrElse IsDBNull(value) Then Return ""
-        Return Replace(CStr(value), "'", "''")
     End Function
 
 End Class

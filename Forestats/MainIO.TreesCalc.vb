@@ -25,7 +25,7 @@ Partial Public Class MainIO
         Dim dAveDiameterByClass As Decimal
         ' Zero-based position of the unnamed sum column in the grouped query. It must change if
         ' the select list changes.
-        Const lEstimate = 3
+        Const iSumColumn = 3
 
         oRs1.CursorLocation = ADODB.CursorLocationEnum.adUseServer
         oRs1.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
@@ -53,7 +53,7 @@ Partial Public Class MainIO
                 ' group's sum of TreeCount times Quantity. For example, DBH 30, TreeCount 2 and a
                 ' group sum of 12 give 5. A zero or null sum throws here, and with no handler the
                 ' remaining groups are left unchanged.
-                dAveDiameterByClass = dAveDiameterByClass / oRs1.Fields(lEstimate).Value
+                dAveDiameterByClass = dAveDiameterByClass / oRs1.Fields(iSumColumn).Value
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
                 oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
@@ -95,7 +95,7 @@ Partial Public Class MainIO
         Dim oRs2 As ADODB.Recordset
         Dim dAveDiameterByClassSpecies As Decimal
         ' The sum is the fifth column here because SpeciesCode comes before it.
-        Const lEstimate = 4
+        Const iSumColumn = 4
 
         oRs1.CursorLocation = ADODB.CursorLocationEnum.adUseServer
         oRs1.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
@@ -116,7 +116,7 @@ Partial Public Class MainIO
 
             Do While oRs2.EOF = False
                 dAveDiameterByClassSpecies = oRs2.Fields("DBH").Value * oRs2.Fields("TreeCount").Value
-                dAveDiameterByClassSpecies = dAveDiameterByClassSpecies / oRs1.Fields(lEstimate).Value
+                dAveDiameterByClassSpecies = dAveDiameterByClassSpecies / oRs1.Fields(iSumColumn).Value
                 oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn 'Specify the connection to the Access database
                 oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
@@ -153,7 +153,7 @@ Partial Public Class MainIO
         Dim oRs1 As New ADODB.Recordset
         Dim oRs2 As ADODB.Recordset
         ' Only Property and Stand come before the sum in this query.
-        Const lEstimate = 2
+        Const iSumColumn = 2
 
         oRs1.CursorLocation = ADODB.CursorLocationEnum.adUseServer
         oRs1.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
@@ -178,7 +178,7 @@ Partial Public Class MainIO
                 oCmd.CommandTimeout = iTimeout 'Specify a time of 60 seconds for the command to complete
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 ' Every tree in the stand gets the same stand total, written one row at a time.
-                oCmd.CommandText = "update TreesCalc set TotalNo = " & Trim(Str(oRs1.Fields(lEstimate).Value)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
+                oCmd.CommandText = "update TreesCalc set TotalNo = " & Trim(Str(oRs1.Fields(iSumColumn).Value)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
                 oCmd.Execute()
                 oRs2.MoveNext()
             Loop
@@ -208,7 +208,7 @@ Partial Public Class MainIO
 
         Dim oRs1 As New ADODB.Recordset
         Dim oRs2 As ADODB.Recordset
-        Const lEstimate = 3
+        Const iSumColumn = 3
 
         oRs1.CursorLocation = ADODB.CursorLocationEnum.adUseServer
         oRs1.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
@@ -235,7 +235,7 @@ Partial Public Class MainIO
                 oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
                 ' Every tree in the class gets the same class total; the class filter is in the
                 ' join above.
-                oCmd.CommandText = "update TreesCalc set TotalNoByClass = " & Trim(Str(oRs1.Fields(lEstimate).Value)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
+                oCmd.CommandText = "update TreesCalc set TotalNoByClass = " & Trim(Str(oRs1.Fields(iSumColumn).Value)) & " where Created = #" & SqlDate(oRs2.Fields("Created").Value) & "# and TreeID = " & oRs2.Fields("TreeID").Value & ";"
                 oCmd.Execute()
                 oRs2.MoveNext()
             Loop
