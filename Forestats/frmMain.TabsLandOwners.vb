@@ -139,7 +139,7 @@ Partial Public Class frmMain
 
         ' Code 8 is Backspace. With the caret at 0 or 1 the combo falls back to its first item, so
         ' the combo must hold at least one item.
-        If Asc(e.KeyChar) = 8 Then
+        If Asc(e.KeyChar) = Keys.Back Then
             oCombo = CType(sender, ComboBox)
             iPosn = oCombo.SelectionStart
             If iPosn <= 1 Then
@@ -148,7 +148,7 @@ Partial Public Class frmMain
         End If
         ' Code 13 is Enter. On the Tree tab it passes the combo's position within pnlTrees to
         ' ProcessEnter.
-        If tabMain.Tabs.Item("Tree").Selected And Asc(e.KeyChar) = 13 Then
+        If tabMain.Tabs.Item("Tree").Selected And Asc(e.KeyChar) = Keys.Enter Then
             oCombo = CType(sender, ComboBox)
             Call ProcessEnter(pnlTrees.Controls.IndexOf(oCombo))
         End If

@@ -445,7 +445,7 @@ ErrHandler:
         Dim iFieldIndex As Integer
         Dim objTextBox As TextBox
         bChange = True
-        If Asc(e.KeyChar) = 13 Then 'Toets Enter
+        If Asc(e.KeyChar) = Keys.Enter Then
             objTextBox = CType(sender, TextBox)
             iFieldIndex = pnlTrees.Controls.IndexOf(objTextBox)
             ProcessEnter(iFieldIndex)
@@ -456,7 +456,7 @@ ErrHandler:
         Dim iFieldIndex As Integer
         Dim objTextBox As TextBox
         bChange = True
-        If Asc(e.KeyChar) = 13 Then 'Toets Enter
+        If Asc(e.KeyChar) = Keys.Enter Then
             objTextBox = CType(sender, TextBox)
             iFieldIndex = pnlTrees.Controls.IndexOf(objTextBox)
             ProcessEnter(iFieldIndex)
@@ -467,7 +467,7 @@ ErrHandler:
         Dim iFieldIndex As Integer
         Dim objTextBox As TextBox
         bChange = True
-        If Asc(e.KeyChar) = 13 Then 'Toets Enter
+        If Asc(e.KeyChar) = Keys.Enter Then
             objTextBox = CType(sender, TextBox)
             iFieldIndex = pnlTrees.Controls.IndexOf(objTextBox)
             ProcessEnter(iFieldIndex)
@@ -477,7 +477,7 @@ ErrHandler:
     Private Sub txtTreeTenYear_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTreeTenYear.KeyPress
         Dim iFieldIndex As Integer
         Dim objTextBox As TextBox
-        If Asc(e.KeyChar) = 13 Then 'Toets Enter
+        If Asc(e.KeyChar) = Keys.Enter Then
             objTextBox = CType(sender, TextBox)
             iFieldIndex = pnlTrees.Controls.IndexOf(objTextBox)
             ProcessEnter(iFieldIndex)

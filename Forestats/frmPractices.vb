@@ -37,7 +37,7 @@ Public Class frmPractices
     ''' </summary>
     Private Sub PracticesReset()
         Dim dtsTableStyle As DataGridTableStyle
-        Dim itmWidth As Integer
+        Dim iWidth As Integer
 
         txtPracticeID.Text = ""
         txtPractice.Text = ""
@@ -49,10 +49,10 @@ Public Class frmPractices
         grdPractices.TableStyles.Clear()
         grdPractices.TableStyles.Add(dtsTableStyle)
 
-        itmWidth = grdPractices.Width
+        iWidth = grdPractices.Width
         ' The grid shows only the practice name: column 1 takes the full width and column 0, the
         ' ID, gets width 0. This relies on PracticeID coming first and Practice second.
-        grdPractices.TableStyles(0).GridColumnStyles(1).Width = itmWidth
+        grdPractices.TableStyles(0).GridColumnStyles(1).Width = iWidth
         grdPractices.TableStyles(0).GridColumnStyles(0).Width = 0
 
         txtPractice.Select()
@@ -213,7 +213,7 @@ Public Class frmPractices
 
     Private Sub itmDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmDelete.Click
         Dim sMessage As String
-        Dim idReturn As Integer
+        Dim iAnswer As Integer
 
         If IsNumeric(txtPracticeID.Text) = False Then
             MsgBox("Must select a row before it can be deleted", _
@@ -221,10 +221,10 @@ Public Class frmPractices
             Exit Sub
         End If
 
-        idReturn = CInt(MsgBox("Do you wish delete all information related to this record?", MsgBoxStyle.YesNo, "Delete Notification"))
+        iAnswer = CInt(MsgBox("Do you wish delete all information related to this record?", MsgBoxStyle.YesNo, "Delete Notification"))
 
         ' 7 is the No answer.
-        If idReturn = 7 Then Exit Sub
+        If iAnswer = MsgBoxResult.No Then Exit Sub
 
         sMessage = oIO.PracticesDelete(txtPracticeID.Text)
 

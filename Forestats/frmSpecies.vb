@@ -37,7 +37,7 @@ Public Class frmSpecies
 	End Sub
 
 	Private Sub grdSpecies_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdSpecies.CurrentCellChanged
-		SelectSpecie()
+		SelectSpecies()
 	End Sub
 	Private Sub PopulateTaperFactor()
 		Dim iCount As Integer
@@ -127,7 +127,7 @@ Public Class frmSpecies
 EventExitSub:
 		SpeciesSaveRtn = sRtn
 	End Function
-	Sub SelectSpecie()
+	Sub SelectSpecies()
 		Dim drFind() As DataRow
 		Dim iPos As Integer
 		If grdSpecies.VisibleRowCount = 0 Then Exit Sub
@@ -175,7 +175,7 @@ EventExitSub:
 		bChange = False
 	End Sub
 	Private Sub grdSpecies_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles grdSpecies.Click
-		SelectSpecie()
+		SelectSpecies()
 	End Sub
 	Private Sub txtCode_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtCode.TextChanged
 		bChange = True
@@ -195,10 +195,10 @@ EventExitSub:
 		End If
 	End Sub
 	Private Sub itmCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles itmCancel.Click
-		Dim iPos As Integer
+		Dim iAnswer As Integer
 		If bChange Then
-			iPos = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-			If iPos = MsgBoxResult.Yes Then
+			iAnswer = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
+			If iAnswer = MsgBoxResult.Yes Then
 				Dim sMsg As String
 				sMsg = SpeciesSaveRtn()
 				If Len(Trim(sMsg)) > 0 Then
@@ -210,14 +210,14 @@ EventExitSub:
 		SpeciesReset()
 	End Sub
 	Private Sub itmDelete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles itmDelete.Click
-		Dim iPos As Integer
+		Dim iAnswer As Integer
 		Dim sMsg As String
 		If Len(Trim(sCodeSelected)) = 0 Then
 			MsgBox("Must select a row before it can be deleted", , "Delete Notification")
 			Exit Sub
 		End If
-		iPos = MsgBox("Do you wish delete all information related to this record?", MsgBoxStyle.YesNo, "Delete Notification")
-		If iPos = MsgBoxResult.No Then Exit Sub
+		iAnswer = MsgBox("Do you wish delete all information related to this record?", MsgBoxStyle.YesNo, "Delete Notification")
+		If iAnswer = MsgBoxResult.No Then Exit Sub
 		sMsg = oIO.SpeciesDelete(sCodeSelected)
 		If Len(sMsg) = 0 Then
 			sCodeSelected = ""
@@ -232,14 +232,14 @@ EventExitSub:
 		Else
 			' Cleared first so the reload gives no save prompt and restores the stored values.
 			bChange = False
-			SelectSpecie()
+			SelectSpecies()
 		End If
 	End Sub
 	Private Sub itmClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles itmClose.Click
-		Dim iPos As Integer
+		Dim iAnswer As Integer
 		If bChange Then
-			iPos = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-			If iPos = MsgBoxResult.Yes Then
+			iAnswer = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
+			If iAnswer = MsgBoxResult.Yes Then
 				Dim sMsg As String
 				sMsg = SpeciesSaveRtn()
 				If Len(Trim(sMsg)) > 0 Then
@@ -282,7 +282,7 @@ EventExitSub:
 	Private Sub cmbKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 		' Character 8 is backspace. At or before the first character it selects index 0, the entry
 		' "1".
-		If Asc(e.KeyChar) = 8 Then
+		If Asc(e.KeyChar) = Keys.Back Then
 			Dim cmbToProcess As ComboBox
 			Dim iPos1 As Integer
 			cmbToProcess = CType(sender, ComboBox)

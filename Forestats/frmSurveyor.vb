@@ -28,13 +28,13 @@ Public Class frmSurveyor
     ''' region lookup in cmbStates_SelectedIndexChanged depends on this alignment.
     ''' </summary>
     Private Sub PopulateStates()
-        Dim slTemp As New SortedList
+        Dim slStates As New SortedList
         Dim i As Integer
         Dim iSelect As Integer
 
-        slTemp = oIO.StatesList()
+        slStates = oIO.StatesList()
         ' With no states available, the free-text box is shown instead of the combo.
-        If slTemp.Count = 0 Then
+        If slStates.Count = 0 Then
             txtState.Visible = True
             cmbStates.Visible = False
         Else
@@ -42,12 +42,12 @@ Public Class frmSurveyor
             cmbStates.Visible = True
             cmbStates.Items.Clear()
             iSelect = 0
-            For i = 0 To slTemp.Count - 1
-                cmbStates.Items.Add(slTemp.GetKey(i))
-                lstUSA.Items.Add(slTemp(slTemp.GetKey(i)))
+            For i = 0 To slStates.Count - 1
+                cmbStates.Items.Add(slStates.GetKey(i))
+                lstUSA.Items.Add(slStates(slStates.GetKey(i)))
                 ' The match ignores case. If the stored state is not in the list, the first entry
                 ' stays selected.
-                If StrComp(CStr(slTemp.GetKey(i)), txtState.Text, CompareMethod.Text) = 0 Then
+                If StrComp(CStr(slStates.GetKey(i)), txtState.Text, CompareMethod.Text) = 0 Then
                     iSelect = i
                 End If
             Next
@@ -90,11 +90,11 @@ Public Class frmSurveyor
         bChange = True
         Dim i As Integer
         Dim sTemp As String
-        Dim ip As Integer
+        Dim iPos As Integer
         Dim sPhone As String
 
         sTemp = Trim(txtPhone.Text)
-        ip = txtPhone.SelectionStart
+        iPos = txtPhone.SelectionStart
         sPhone = ""
         sTemp = Replace(sTemp, "-", "")
         For i = 1 To Len(sTemp)
@@ -112,10 +112,10 @@ Public Class frmSurveyor
         ' produces the same string.
         txtPhone.Text = sPhone
         'Need to place the cursor in the best place
-        If ip = 4 Or ip = 8 Then
-            ip = ip + 1
+        If iPos = 4 Or iPos = 8 Then
+            iPos = iPos + 1
         End If
-        txtPhone.SelectionStart = ip
+        txtPhone.SelectionStart = iPos
     End Sub
 
     Private Sub txtEMail_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEMail.TextChanged
@@ -195,7 +195,6 @@ Public Class frmSurveyor
     Private Function SaveRtn() As Boolean
         drSurveyor("ID") = iID
         drSurveyor("LastName") = txtLastName.Text
-        drSurveyor("LastName") = txtLastName.Text
         drSurveyor("FirstName") = txtFirstName.Text
         drSurveyor("AddressLine1") = txtAddr1.Text
         drSurveyor("AddressLine2") = txtAddr2.Text
@@ -205,27 +204,27 @@ Public Class frmSurveyor
         drSurveyor("Phone") = txtPhone.Text
         drSurveyor("EMailAddress") = txtEMail.Text
 
-        Dim sTmp As String = oIO.SurveyorSave(drSurveyor)
+        Dim sError As String = oIO.SurveyorSave(drSurveyor)
         ' An empty string from SurveyorSave means success, and anything else is an error message
         ' to show. The record is then re-read, so the form reflects what was stored.
-        If Len(sTmp) = 0 Then
+        If Len(sError) = 0 Then
             bChange = False
             SaveRtn = True
             SurveyorReset()
         Else
-            MsgBox(sTmp, MsgBoxStyle.Critical, "Change Notification")
+            MsgBox(sError, MsgBoxStyle.Critical, "Change Notification")
             SaveRtn = False
         End If
 
     End Function
 
     Private Sub itmClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmClose.Click
-        Dim i As Integer
+        Dim iAnswer As Integer
 
         If bChange Then
-            i = MsgBox("Changes have been made.  Do you wish to save them before continuing?", _
+            iAnswer = MsgBox("Changes have been made.  Do you wish to save them before continuing?", _
                      MsgBoxStyle.YesNo, "Change Notification")
-            If i = MsgBoxResult.Yes Then
+            If iAnswer = MsgBoxResult.Yes Then
                 ' A failed save keeps the form open. Answering No discards the changes.
                 If Not SaveRtn() Then
                     Exit Sub

@@ -123,20 +123,18 @@ PROC_EXIT:
         MsgBox(Str(Err.Number) & ": " & Err.Description)
     End Sub
     Private Function FolderCheck() As Boolean
-        Dim oFile As MainIO
-        Dim iCnt As Integer
-        oFile = New MainIO
+        Dim iPos As Integer
 
         FolderCheck = False
         Dim sName As String
         Dim sPath As String
         sPath = Me.txtLocation.Text
-        iCnt = InStrRev(sPath, "/")
-        If iCnt = 0 Then
-            iCnt = InStrRev(sPath, "\")
+        iPos = InStrRev(sPath, "/")
+        If iPos = 0 Then
+            iPos = InStrRev(sPath, "\")
         End If
-        If iCnt > 0 Then
-            sPath = Mid(sPath, iCnt + 1)
+        If iPos > 0 Then
+            sPath = Mid(sPath, iPos + 1)
         End If
 
         sName = Me.txtLocation.Text & "\ForeSTats.mdb"

@@ -197,7 +197,7 @@ Public Class frmTreeClasses
             Response = MsgBox("Changes have been made.  Do you wish to save them before continuing?",  _
             MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1, "Change Notification")
             ' 6 is the Yes result.
-            If Response = 6 Then
+            If Response = MsgBoxResult.Yes Then
                 Dim sMsg As String = TreeClassesSaveRtn()
                 ' A failed save stops here so the entries stay on screen and no other row is
                 ' loaded.
@@ -362,7 +362,7 @@ Public Class frmTreeClasses
     Private Sub cmbKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim cb As System.Windows.Forms.ComboBox = DirectCast(sender, System.Windows.Forms.ComboBox)
         ' 8 is Backspace. Deleting from the first character returns the box to item 0, "0".
-        If Asc(e.KeyChar) = 8 Then
+        If Asc(e.KeyChar) = Keys.Back Then
             Select Case cb.SelectionStart
                 Case Is <= 1
                     cb.SelectedIndex = 0

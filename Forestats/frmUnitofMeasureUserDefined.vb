@@ -245,7 +245,7 @@ Public Class frmUnitofMeasureUserDefined
         Dim txtBox As System.Windows.Forms.textbox
         ' Only Enter (character 13) moves focus on to the next grid box. Other keys go through
         ' unchanged.
-        If Asc(e.KeyChar) <> 13 Then Exit Sub
+        If Asc(e.KeyChar) <> Keys.Enter Then Exit Sub
         txtBox = CType(sender, TextBox)
         iCounter = Me.Controls.IndexOf(txtBox)
         iCount = Me.Controls.Count
