@@ -6,9 +6,6 @@ Imports Infragistics.Win
 
 Partial Public Class MainIO
 
-#Region " Class Data "
-#End Region
-
 #Region " Plots Methods "
 
     ''' <summary>

@@ -11,10 +11,6 @@ Imports System.Runtime.InteropServices.Marshal
 
 
 Partial Public Class MainIO
-#Region "   Data   "
-
-#End Region
-
 #Region "   Plot radius by prism factor   "
 
 #Region "   Delete   "

@@ -16,10 +16,6 @@ Imports CrystalDecisions.Shared
 
 Partial Public Class MainIO
 
-#Region "Local variables"
-
-#End Region
-
 #Region "Sync Methods"
 
   ''' <summary>

@@ -4,9 +4,6 @@ Option Explicit On
 Partial Public Class frmMain
    Inherits System.Windows.Forms.Form
 
-#Region "Module level declarations"
-#End Region
-
    ''' <summary>
    ''' Returns the first validation message. If validation passes, it returns the result of
    ''' LandOwnersSave. A runtime error returns the error's description.

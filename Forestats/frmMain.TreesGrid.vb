@@ -11,10 +11,6 @@ Imports System.Data.OleDb
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Windows Form Designer generated code "
-
-#End Region
-
     Private Sub TreesAddColumn()
         ' Incremented before the columns are built so each Add method colours the new row by its
         ' own parity.

@@ -6,13 +6,6 @@ Imports System.Data.DataView
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-#Region "Variables"
-#End Region
-
 #Region "Trees"
     ' Trees Changed Event
     Private Sub btnRemove_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRemove.Click

@@ -42,7 +42,7 @@ ErrHandler:
         Me.Close()
     End Sub
 
-    Private Sub btnReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmReset.Click
+    Private Sub itmReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmReset.Click
         PrismsReset()
     End Sub
 
