@@ -330,7 +330,7 @@ DamnErrorHandler:
         On Error GoTo DamnErrorHandler
 
 100:
-        Dim s As String                                                                 'Generic string variable
+        Dim sExtension As String                                                        'File extension of the location
 
         Dim slResults As New SortedList                                                 'Results list
 
@@ -342,8 +342,8 @@ DamnErrorHandler:
         Dim iTree As Integer = 0
 
         'Get our remote path in order
-110:        s = Right(Trim(sLocation), 4)
-        If StrComp(s, ".mdb", CompareMethod.Text) <> 0 Then Exit Function
+110:        sExtension = Right(Trim(sLocation), 4)
+        If StrComp(sExtension, ".mdb", CompareMethod.Text) <> 0 Then Exit Function
 
         'Establish the local connection
 120:        If Not EstablishConnection() Then Exit Function

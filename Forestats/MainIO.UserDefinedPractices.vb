@@ -19,7 +19,7 @@ Partial Public Class MainIO
     ''' combined. The list is empty when no connection can be made.
     ''' </summary>
     Public Function PrincipalMeridianRangeList(ByVal sState As String, ByVal sCounty As String, ByVal sTownship As String) As SortedList
-        Dim sRangeList As New SortedList()
+        Dim slRanges As New SortedList()
         Dim sSQL As String
         If EstablishConnection() Then
             ' Doubling single quotes keeps names containing apostrophes inside the SQL string
@@ -36,7 +36,7 @@ Partial Public Class MainIO
             While (Not (oRS.EOF))
                 ' Distinct keeps the keys unique within this query. The list orders them by its
                 ' own key comparison, not by the SQL order.
-                sRangeList.Add(oRS.Fields("Range").Value, oRS.Fields("Range").Value)
+                slRanges.Add(oRS.Fields("Range").Value, oRS.Fields("Range").Value)
                 oRS.MoveNext()
             End While
             oRS.Close()
@@ -54,15 +54,15 @@ Partial Public Class MainIO
                 ' A range found in Properties may already be listed from PrincipalMeridian.
                 ' SortedList.Add throws on a duplicate key, so this check keeps the combined list
                 ' free of repeats.
-                If sRangeList.ContainsKey(oRS.Fields("Range").Value) = False Then
-                    sRangeList.Add(oRS.Fields("Range").Value, oRS.Fields("Range").Value)
+                If slRanges.ContainsKey(oRS.Fields("Range").Value) = False Then
+                    slRanges.Add(oRS.Fields("Range").Value, oRS.Fields("Range").Value)
                 End If
                 oRS.MoveNext()
             End While
             oRS.Close()
         End If
 
-        Return sRangeList
+        Return slRanges
     End Function
 
     ''' <summary>
@@ -74,10 +74,10 @@ Partial Public Class MainIO
         On Error GoTo ErrorHandler
 
 100:
-110:    Dim e As String = ""
+110:    Dim sError As String = ""
 
 200:    If EstablishConnection() = False Then
-            e = "Error during save: Connection could not be established"
+            sError = "Error during save: Connection could not be established"
         Else
 
 210:        oCmd = New ADODB.Command
@@ -90,7 +90,7 @@ Partial Public Class MainIO
 230:        oCmd.Execute()
         End If
 
-999:    Return e
+999:    Return sError
 
 ErrorHandler:
         Return "Error during save: Please retry."
@@ -151,17 +151,17 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
 100:
-110:    Dim e As String = ""
+110:    Dim sError As String = ""
         Dim drUnitOfMeasureUserDefined As DataRow
 
 200:    If EstablishConnection() = False Then
-            e = "Error during save: Connection could not be established"
+            sError = "Error during save: Connection could not be established"
         Else
             ' The delete and the inserts run in one transaction, so a failed insert keeps the old rows.
             oConn.BeginTrans()
-210:        e = UnitOfMeasureUserDefinedDelete()
+210:        sError = UnitOfMeasureUserDefinedDelete()
             ' A delete error is returned as it is, and no rows are inserted over the old ones.
-            If Len(e) > 0 Then
+            If Len(sError) > 0 Then
                 oConn.RollbackTrans()
                 GoTo 999
             End If
@@ -183,7 +183,7 @@ ErrorHandler:
 
         End If
 
-999:    Return e
+999:    Return sError
 
 ' Err.Erl gives the last numbered label reached. For example, 320 means the failure came while
 ' building or running an insert.
@@ -198,10 +198,10 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
 100:
-110:    Dim e As String = ""
+110:    Dim sError As String = ""
 
 200:    If EstablishConnection() = False Then
-            e = "Error during save: Connection could not be established"
+            sError = "Error during save: Connection could not be established"
         Else
 
 210:        oCmd = New ADODB.Command
@@ -214,7 +214,7 @@ ErrorHandler:
 230:        oCmd.Execute()
         End If
 
-999:    Return e
+999:    Return sError
 
 ErrorHandler:
         Return "Error during save: Please retry."
@@ -263,15 +263,15 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
 100:
-110:    Dim e As String = ""
+110:    Dim sError As String = ""
         Dim drUnitOfMeasureUserDefinedDisplay As DataRow
         Dim iCounter As Int32
 
 200:    If EstablishConnection() = False Then
-            e = "Error during save: Connection could not be established"
+            sError = "Error during save: Connection could not be established"
         Else
-210:        e = UnitOfMeasureUserDefinedDisplayDelete()
-            If Len(e) > 0 Then GoTo 999
+210:        sError = UnitOfMeasureUserDefinedDisplayDelete()
+            If Len(sError) > 0 Then GoTo 999
 
 220:        iCounter = 0
 
@@ -292,7 +292,7 @@ ErrorHandler:
 
         End If
 
-999:    Return e
+999:    Return sError
 
 ErrorHandler:
         Return "Internal Error (" & Err.Erl & "): " & Err.Description
@@ -385,15 +385,15 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
 100:
-110:    Dim e As String = ""
+110:    Dim sError As String = ""
 
-200:    If Len(Trim(drPractice("Practice"))) = 0 Then e = "Practice must be enterred"
+200:    If Len(Trim(drPractice("Practice"))) = 0 Then sError = "Practice must be enterred"
 
-300:    If Len(Trim(e)) = 0 Then
+300:    If Len(Trim(sError)) = 0 Then
             ' Reached only when the name is not blank. A blank or whitespace-only name returns its
             ' message without connecting.
             If EstablishConnection() = False Then
-                e = "Error during save: Connection could not be established"
+                sError = "Error during save: Connection could not be established"
             Else
 310:            oCmd = New ADODB.Command
                 oCmd.ActiveConnection = oConn
@@ -413,7 +413,7 @@ ErrorHandler:
             End If
         End If
 
-999:    Return e
+999:    Return sError
 
 ErrorHandler:
         Return "Internal Error (" & Err.Erl & "): " & Err.Description
@@ -425,10 +425,10 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
 100:
-110:    Dim e As String = ""
+110:    Dim sError As String = ""
 
 200:    If EstablishConnection() = False Then
-            e = "Error during save: Connection could not be established"
+            sError = "Error during save: Connection could not be established"
         Else
 
 210:        oCmd = New ADODB.Command
@@ -441,7 +441,7 @@ ErrorHandler:
 230:        oCmd.Execute()
         End If
 
-999:    Return e
+999:    Return sError
 
 ' Unlike the save handlers, this one reports no label number.
 ErrorHandler:
