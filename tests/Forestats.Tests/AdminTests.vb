@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Forestats
 
 ''' <summary>
-''' Jobs 7 to 12: states, species, tree classes, prisms, slopes, practices.
+''' The lists kept by the program: states, species, tree classes, prisms, slopes, practices.
 ''' </summary>
 Public Class AdminTests
 

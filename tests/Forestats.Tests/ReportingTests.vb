@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Forestats
 
 ''' <summary>
-''' Jobs 18 to 22: reports, export, synchronise, exit, compaction.
+''' Reports, export, synchronise, exit, compaction.
 ''' </summary>
 Public Class ReportingTests
 

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Forestats
 
 ''' <summary>
-''' Jobs 2 to 6: EULA, licensing, about, surveyor, unit of measure.
+''' Setting up: EULA, licensing, about, surveyor, unit of measure.
 ''' </summary>
 Public Class SetupTests
 

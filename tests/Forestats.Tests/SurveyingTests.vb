@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Forestats
 
 ''' <summary>
-''' Jobs 13 to 17: landowners, properties, stands, plots and trees, on frmMain's tabs.
+''' Surveying: landowners, properties, stands, plots and trees, on frmMain's tabs.
 ''' </summary>
 Public Class SurveyingTests
 
