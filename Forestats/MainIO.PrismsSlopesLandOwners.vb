@@ -11,7 +11,7 @@ Imports System.Runtime.InteropServices.Marshal
 
 
 Partial Public Class MainIO
-#Region "   Plot radius by prism factor   "
+#Region "   Tree classes and prisms   "
 
 #Region "   Delete   "
 

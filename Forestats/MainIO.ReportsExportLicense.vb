@@ -380,7 +380,7 @@ DamnErrorHandler:
 
     End Function
 
-#Region " Private Functions "
+#Region " License and current selection "
 
     Public Function LicenseRead() As DataTable
         Dim dtReturn As New DataTable
