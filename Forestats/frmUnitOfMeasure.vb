@@ -66,14 +66,14 @@ Public Class frmUnitOfMeasure
         bChange = True
     End Sub
     Private Sub SaveRtn()
-        Dim iAns As Integer
+        Dim iFormula As Integer
         Dim strMsg As String
 
-        iAns = lstFormula.SelectedIndex
+        iFormula = lstFormula.SelectedIndex
         ' FormulaCode is 1-based while the list is 0-based, so the third item (index 2) is saved
         ' as 3. No selection (-1) saves 0.
-        iAns = iAns + 1
-        drUnitOfMeasure("FormulaCode") = iAns
+        iFormula = iFormula + 1
+        drUnitOfMeasure("FormulaCode") = iFormula
 
         drUnitOfMeasure("Metric") = chkMetric.Checked
 
