@@ -60,7 +60,7 @@ Partial Public Class frmMain
     Private Sub itmScrnSlopes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmScrnSlopes.Click
         Call CallSlopesForm()
     End Sub
-    Private Sub ItmScrnPractices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmScrnPractices.Click
+    Private Sub itmScrnPractices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmScrnPractices.Click
         Call CallPracticesForm()
     End Sub
     Private Sub itmScrnPrisms_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmScrnPrisms.Click
