@@ -31,7 +31,8 @@ Public Class frmCopying
         Me.lblInstructions.Text = "Once the destination location is set, the export feature in the menu can be accessed.  This will export the data from system to the destination location.  Upon completion, the form will close.  If you do not wish to export to the desired location, please select close from the menu."
         Call FolderBrowse()
         If Not System.IO.Directory.Exists(Me.txtLocation.Text) Then
-            Call CallCloseForm()
+            ' Closed once Load is over: Mono's Show fails on a form closed inside its own Load.
+            Me.BeginInvoke(New MethodInvoker(AddressOf CallCloseForm))
         End If
 
     End Sub

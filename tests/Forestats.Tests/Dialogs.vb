@@ -11,7 +11,7 @@ Public Module Dialogs
     Private oTimer As Timer
 
     ''' <summary>
-    ''' Queues the buttons ("Yes", "No", "OK") to press on the next message boxes, in order.
+    ''' Queues the buttons ("Yes", "No", "OK", "Cancel") to press on the next message boxes and folder browsers, in order.
     ''' </summary>
     Public Sub Answer(ByVal ParamArray sButtons() As String)
         Messages.Clear()
@@ -28,8 +28,10 @@ Public Module Dialogs
 
     Private Sub oTimer_Tick(ByVal sender As Object, ByVal e As EventArgs)
         For Each frm As Form In Application.OpenForms
-            If frm.GetType().Name <> "MessageBoxForm" OrElse Not frm.Visible Then Continue For
-            Messages.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)))
+            ' The folder browser is kept by its title.
+            If frm.GetType().Name <> "MessageBoxForm" AndAlso frm.Text <> "Browse For Folder" OrElse Not frm.Visible Then Continue For
+            Dim oText As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Messages.Add(If(oText Is Nothing, frm.Text, CStr(oText.GetValue(frm))))
             ' A message nobody expected is closed with No, or else OK, so that the test goes on and
             ' fails on what it checks.
             Dim sButtons As String() = If(sAnswers.Count > 0, New String() {sAnswers.Dequeue()}, New String() {"No", "OK"})

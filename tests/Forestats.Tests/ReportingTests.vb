@@ -79,6 +79,16 @@ Public Class ReportingTests
         Dim oIO As New MainIO
         SurveyingTests.BuildChain(oIO, "Smith", 2)
         Dim sFolder As String = Directory.CreateDirectory("export").FullName
+        ' Cancel in the folder browser closes the export screen, and the main window goes on.
+        Using frmHome As New frmMain
+            frmHome.Show()
+            Application.DoEvents()
+            Dialogs.Answer("Cancel")
+            frmHome.itmScrnExportData.PerformClick()
+            Application.DoEvents()
+            Assert.Equal(New String() {"Browse For Folder"}, Dialogs.Messages)
+            Assert.Empty(Application.OpenForms.OfType(Of frmCopying)())
+        End Using
         Using frm As New frmCopying
             frm.txtLocation.Text = sFolder
             Dialogs.Answer("OK")
